@@ -399,7 +399,7 @@ Partial Public Class frm_Main
 
                     'Aktuellen Termin Tisch checken, schon reserviert
                     '======================================================================
-                    mgesamtPersonenReserviert = mTisch(mDatum, 0, ReservierungsZeitfenster, mTab.Tag, ctrl.Tag)
+                    mgesamtPersonenReserviert = mTisch.GetPersonenVomTisch(mDatum, 0, ReservierungsZeitfenster, mTab.Tag, ctrl.Tag)
                     ToolTip.SetToolTip(ctrl, mTisch.TischReservierungToolTip)
 
                     'Anzahl Personen Tischplatz

@@ -294,7 +294,7 @@ Public Class frm_Webserver
 
                         If mmAnzeigeAlle = True Then buffer = Replace(buffer, "@@ANZEIGEALLE@@", "checked")
                         buffer = Replace(buffer, "@@SELECT_DATE@@", HtmlText(mmDate))
-                        buffer = Replace(buffer, "@@GANTTDATE@@", Month(mmDate) & "/" & Day(mmDate) & "/" & Year(mmDate))
+                        buffer = Replace(buffer, "@@GANTTDATE@@", Month(mmDate) & "/" & DateAndTime.Day(mmDate) & "/" & Year(mmDate))
                         Dim mmTerminTabelle As New DataSet
                         Dim mmGanttTerminTabelle As New DataSet
 

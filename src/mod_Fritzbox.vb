@@ -1,4 +1,4 @@
-Imports System.Runtime.Serialization.Formatters.Binary
+﻿Imports System.Runtime.Serialization.Formatters.Binary
 Imports Microsoft.VisualBasic
 Imports System.DateTime
 Imports System.Environment
@@ -44,5 +44,25 @@ Module mod_Fritzbox
         mrst.Close()
         mrst = Nothing
         Return mLastCall
+    End Function
+
+    ''' <summary>
+    ''' Stores a Fritz!Box call monitor line (date;event;id;caller;called;...) in Call when it is
+    ''' an incoming call (RING) to TargetCallingNumber, or to any number when that is empty.
+    ''' Returns the caller's number, or "" when the line is not stored.
+    ''' </summary>
+    Public Function SaveCallMonitorLine(ByVal mLine As String) As String
+        Dim mFields() As String = Split(mLine, ";")
+        If UBound(mFields) < 4 OrElse mFields(1) <> "RING" Then Return ""
+        If TargetCallingNumber <> "" And mFields(4) <> TargetCallingNumber Then Return ""
+        Using mCon As New System.Data.SqlClient.SqlConnection(DatabaseSQLConnect)
+            Dim mCmd As New System.Data.SqlClient.SqlCommand("Insert into Call (Call_CallerNumber,Call_CalledNumber,Call_DateFromSystemTime,Call_Disabled) values (@Caller,@Called,@Time,0)", mCon)
+            mCmd.Parameters.AddWithValue("@Caller", mFields(3))
+            mCmd.Parameters.AddWithValue("@Called", mFields(4))
+            mCmd.Parameters.AddWithValue("@Time", Now)
+            mCon.Open()
+            mCmd.ExecuteNonQuery()
+        End Using
+        Return mFields(3)
     End Function
 End Module

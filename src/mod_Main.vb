@@ -44,14 +44,6 @@ Module mod_Main
     Private m_Rnd As New Random()
 
 
-    Public Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" _
-(ByVal lpApplicationname As String, ByVal lpKeyName As String, ByVal lsString As String, ByVal lplFilename As String) As Integer
-
-    'Deklarieren der Win32-Funktion zum Auslesen von Werten aus einer INI-Datei
-    Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" _
-    (ByVal lpApplicationname As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal _
-    lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
-
     Public Sub SaveINISetting(mTarget As String, Setting As String, mValue As String)
 
         WritePrivateProfileString(mTarget, Setting, mValue, My.Application.Info.DirectoryPath & "\Reservierungsplan.ini")
@@ -531,7 +523,7 @@ Fehler:
 
     Public Function DatetimeToFilename() As String
 
-        DatetimeToFilename = Year(Now) & "_" & Right("00" & Month(Now), 2) & "_" & Right("00" & Day(Now), 2) & "_" & Right("00" & Hour(Now), 2) & "_" & Right("00" & Minute(Now), 2) & "_" & Right("00" & Second(Now), 2)
+        DatetimeToFilename = Year(Now) & "_" & Right("00" & Month(Now), 2) & "_" & Right("00" & DateAndTime.Day(Now), 2) & "_" & Right("00" & Hour(Now), 2) & "_" & Right("00" & Minute(Now), 2) & "_" & Right("00" & Second(Now), 2)
 
     End Function
 
