@@ -421,7 +421,7 @@ Public Class frm_Webserver
     End Sub
     Private Sub mainRequestLoop()
         listener = New HttpListener()
-        listener.Prefixes.Add("Http://*:" + Port.ToString() + "/" + basePath + "/")
+        listener.Prefixes.Add("http://*:" + Port.ToString() + "/" + basePath + "/")
         listener.Start()
         Dim tt() As System.Net.IPAddress
         Dim tte As System.Net.IPAddress
