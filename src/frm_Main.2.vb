@@ -153,7 +153,7 @@ Partial Public Class frm_Main
             Dim imgColumn As New DataGridViewImageColumn
 
             ' Grafik einlesen
-            Dim img As Image = Image.FromFile(GetAppPath() & "\Edit.png")
+            Dim img As Image = Image.FromFile(IO.Path.Combine(GetAppPath(), "Edit.png"))
 
             ' Grafik zuweisen
             imgColumn.Image = img
