@@ -1,4 +1,4 @@
-﻿Public Class frm_Gantt
+Public Class frm_Gantt
     Inherits System.Windows.Forms.Form
     Friend WithEvents web_Gantt As New WebBrowser
 

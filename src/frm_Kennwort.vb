@@ -1,4 +1,4 @@
-﻿Public Class frm_Kennwort
+Public Class frm_Kennwort
     Inherits System.Windows.Forms.Form
     Public FormOpener As Form
     Public Kennwort As String = ""

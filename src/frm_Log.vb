@@ -1,4 +1,4 @@
-﻿Public Class frm_Log
+Public Class frm_Log
     Inherits System.Windows.Forms.Form
     Friend WithEvents lis_LogJob As New ListBox
     Friend WithEvents lis_LogJobError As New ListBox

@@ -178,6 +178,7 @@ Partial Public Class frm_Main
 
         Me.Text = "Reservierungsplan V1.9 - " & Terminal_Name
         If CheckUpdate Then
+            tim_CheckUpdate.Enabled = True
             If CheckForUpdate(True) Then
                 SetLog("Es ist ein Update verfügbar")
                 Show_not_App("Es ist ein Update verfügbar", ToolTipIcon.Info)

@@ -477,7 +477,7 @@ Partial Public Class frm_Main
 
             ' mRot is the free share in percent. With 40 seats and 10 reserved it is 75, and it
             ' exceeds 100 only when the reserved count is negative.
-            mRot = 100 * (mMaxPersonen - mgesamtPersonenReserviert) / mMaxPersonen
+            mRot = If(mMaxPersonen = 0, 0, 100 * (mMaxPersonen - mgesamtPersonenReserviert) / mMaxPersonen)
             If mRot > 100 Then
                 lbl_Hinweis.Text = "Raum " & CStr(mRaum.Raum_Bezeichnung) & " überbucht !"
             End If
@@ -618,7 +618,7 @@ Partial Public Class frm_Main
 
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs)
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles cmd_Heute.Click
 
         ' The string is converted to a Date with the current culture, setting today at 16:00.
         pick_Temin.Value = Format(DateValue(Now), "dd.MM.yyyy") & " 16:00:00"
@@ -680,7 +680,7 @@ Partial Public Class frm_Main
 
     End Sub
 
-    Private Sub rad_TagFenster_Zeitfenster_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub rad_TagFenster_Zeitfenster_CheckedChanged(sender As Object, e As EventArgs) Handles rad_TagFenster_Zeitfenster.CheckedChanged
 
         tim_RefreshTische.Enabled = False
         tim_RefreshTische.Enabled = True
@@ -688,7 +688,7 @@ Partial Public Class frm_Main
 
     End Sub
 
-    Private Sub rad_TagFenster_Tag_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub rad_TagFenster_Tag_CheckedChanged(sender As Object, e As EventArgs) Handles rad_TagFenster_Tag.CheckedChanged
 
         tim_RefreshTische.Enabled = False
         tim_RefreshTische.Enabled = True

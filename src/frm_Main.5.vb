@@ -446,6 +446,203 @@ ErrorHandler:
         LoadTerminTabelle("", CLng(0), 0, Now, 0, False, CLng(tab_Räume.SelectedTab.Tag), False, False, False)
     End Sub
 
+    Private Sub cmd_TimeHourUp_Click(sender As Object, e As EventArgs) Handles cmd_TimeHourUp.Click
+        pick_Temin.Value = pick_Temin.Value.AddHours(1)
+    End Sub
+
+    Private Sub cmd_TimeHourDown_Click(sender As Object, e As EventArgs) Handles cmd_TimeHourDown.Click
+        pick_Temin.Value = pick_Temin.Value.AddHours(-1)
+    End Sub
+
+    Private Sub cmd_TimeMinutesUp_Click(sender As Object, e As EventArgs) Handles cmd_TimeMinutesUp.Click
+        pick_Temin.Value = pick_Temin.Value.AddMinutes(15)
+    End Sub
+
+    Private Sub cmd_TimeMinutesDown_Click(sender As Object, e As EventArgs) Handles cmd_TimeMinutesDown.Click
+        pick_Temin.Value = pick_Temin.Value.AddMinutes(-15)
+    End Sub
+
+    Private Sub com_Reservierfenster_TextChanged(sender As Object, e As EventArgs) Handles com_Reservierfenster.TextChanged
+        If StartInit = True Then Exit Sub
+        If IsNumeric(com_Reservierfenster.Text) = False Then Exit Sub
+        ReservierungsZeitfenster = CLng(com_Reservierfenster.Text)
+        SaveINISetting("Reservierungsplan", "ReservierungsZeitfenster", ReservierungsZeitfenster)
+        tim_RefreshTische.Enabled = False
+        tim_RefreshTische.Enabled = True
+    End Sub
+
+    Private Sub txt_TerminSuche_Click(sender As Object, e As EventArgs) Handles txt_TerminSuche.Click
+        txt_TerminSuche.SelectAll()
+    End Sub
+
+    Private Sub LogToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LogToolStripMenuItem.Click
+        frm_Log.Show()
+    End Sub
+
+    Private Sub InfoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles InfoToolStripMenuItem.Click
+        SplashScreen1.ShowDialog()
+    End Sub
+
+    Private Sub HilfeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles HilfeToolStripMenuItem.Click
+        System.Diagnostics.Process.Start(SplashScreen1.LinkLabel1.Text)
+    End Sub
+
+    Private Sub EinstellungenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EinstellungenToolStripMenuItem.Click
+        If frm_Einstellungen.ShowDialog() = DialogResult.OK Then
+            LoadTerminTabelle("", CLng(0), 0, pick_Temin.Value, 0, False, CLng(tab_Räume.SelectedTab.Tag), False, False, False)
+        End If
+    End Sub
+
+    Private Sub lbl_Webserver_Click(sender As Object, e As EventArgs) Handles lbl_Webserver.Click
+        If WebserverAccessUrl <> "" Then System.Diagnostics.Process.Start(WebserverAccessUrl)
+    End Sub
+
+    Private Sub lbl_CallMonitor_Click(sender As Object, e As EventArgs) Handles lbl_CallMonitor.Click
+        MsgBox("Der Anrufmonitor der Fritzbox wird mit einem Telefon an der Fritzbox eingeschaltet: #96*5* wählen." & vbCrLf & vbCrLf _
+            & "In Reservierungsplan.ini:" & vbCrLf _
+            & "FritzHost = Name oder Adresse der Fritzbox (jetzt " & FritzHost & ")" & vbCrLf _
+            & "FritzPort = Port des Anrufmonitors (jetzt " & FritzPort & ")" & vbCrLf _
+            & "TargetCallingNumber = nur Anrufe an diese Nummer aufnehmen, leer für alle (jetzt " & TargetCallingNumber & ")", MsgBoxStyle.Information, "Fritzbox")
+    End Sub
+
+    ''' <summary>Draws rooms, tables and the overview again after a room or table changed.</summary>
+    Private Sub ReloadRäumeUndTische()
+        ' As at start, clearing and adding the tabs must not reload the list tab by tab.
+        Dim mTab As Integer = tab_Räume.SelectedIndex
+        StartInit = True
+        LoadRäumeTab()
+        LoadTische()
+        TischeInit()
+        If mTab < tab_Räume.TabCount Then tab_Räume.SelectedIndex = mTab
+        StartInit = False
+        TischeUpdate(pick_Temin.Value, True)
+        LoadDragDrop()
+    End Sub
+
+    Private Sub mnu_NeuerRaum_Click(sender As Object, e As EventArgs) Handles mnu_NeuerRaum.Click
+        Dim mName As String = Trim(InputBox("Name des neuen Raums", "Neuer Raum"))
+        If mName = "" Then Exit Sub
+        Using mCon As New System.Data.SqlClient.SqlConnection(DatabaseSQLConnect)
+            Dim mCmd As New System.Data.SqlClient.SqlCommand("Insert into StammdatenRaum (Raum_Bezeichnung,Raum_Sortierung,Raum_Icon_im_Kalender) select @Name, isnull(max(Raum_Sortierung),0)+1, 0 from StammdatenRaum", mCon)
+            mCmd.Parameters.AddWithValue("@Name", mName)
+            mCon.Open()
+            mCmd.ExecuteNonQuery()
+        End Using
+        SetLog("New room " & mName)
+        ReloadRäumeUndTische()
+    End Sub
+
+    Private Sub mnu_LöschenRaum_Click(sender As Object, e As EventArgs) Handles mnu_LöschenRaum.Click
+        If tab_Räume.SelectedTab Is Nothing Then Exit Sub
+        If MsgBox("Raum " & tab_Räume.SelectedTab.Text & " mit allen Tischen löschen ?", vbQuestion + vbYesNo, "Raum löschen") <> vbYes Then Exit Sub
+        Using mCon As New System.Data.SqlClient.SqlConnection(DatabaseSQLConnect)
+            Dim mCmd As New System.Data.SqlClient.SqlCommand("Delete from StammdatenTische where Tisch_Raum_ID=@Raum; Delete from StammdatenRaum where Raum_ID=@Raum", mCon)
+            mCmd.Parameters.AddWithValue("@Raum", CLng(tab_Räume.SelectedTab.Tag))
+            mCon.Open()
+            mCmd.ExecuteNonQuery()
+        End Using
+        SetLog("Deleted room " & tab_Räume.SelectedTab.Text)
+        ReloadRäumeUndTische()
+    End Sub
+
+    Private Sub mnu_NeuerTisch_Click(sender As Object, e As EventArgs) Handles mnu_NeuerTisch.Click
+        If tab_Räume.SelectedTab Is Nothing Then Exit Sub
+        Dim mNummer As String = Trim(InputBox("Nummer des neuen Tisches", "Neuer Tisch"))
+        If mNummer = "" Then Exit Sub
+        ' The first place on a 120 pixel grid that no table of the room covers yet.
+        Dim mPlatz As New Rectangle(20, 20, 80, 80)
+        Dim mFrei As Boolean = False
+        Do Until mFrei
+            mFrei = True
+            For Each ctrl As Control In tab_Räume.SelectedTab.Controls
+                If ctrl.Bounds.IntersectsWith(mPlatz) Then mFrei = False
+            Next
+            If mFrei = False Then
+                mPlatz.X += 120
+                If mPlatz.Right > tab_Räume.SelectedTab.ClientSize.Width Then
+                    mPlatz.X = 20
+                    mPlatz.Y += 120
+                End If
+            End If
+        Loop
+        Using mCon As New System.Data.SqlClient.SqlConnection(DatabaseSQLConnect)
+            Dim mCmd As New System.Data.SqlClient.SqlCommand("Insert into StammdatenTische (Tisch_Raum_ID,Tisch_Nummer,Tisch_MaxPersonen,Tisch_Pos_Top,Tisch_Pos_Left,Tisch_Pos_Height,Tisch_Pos_Width) values (@Raum,@Nummer,@Personen,@Top,@Left,@Height,@Width)", mCon)
+            mCmd.Parameters.AddWithValue("@Raum", CLng(tab_Räume.SelectedTab.Tag))
+            mCmd.Parameters.AddWithValue("@Nummer", mNummer)
+            mCmd.Parameters.AddWithValue("@Personen", StandardGästezahl)
+            mCmd.Parameters.AddWithValue("@Top", mPlatz.Y)
+            mCmd.Parameters.AddWithValue("@Left", mPlatz.X)
+            mCmd.Parameters.AddWithValue("@Height", mPlatz.Height)
+            mCmd.Parameters.AddWithValue("@Width", mPlatz.Width)
+            mCon.Open()
+            mCmd.ExecuteNonQuery()
+        End Using
+        SetLog("New table " & mNummer)
+        ReloadRäumeUndTische()
+    End Sub
+
+    Private Sub mnu_LöschenTisch_Click(sender As Object, e As EventArgs) Handles mnu_LöschenTisch.Click
+        If tab_Räume.SelectedTab Is Nothing Then Exit Sub
+        Dim mNummer As String = Trim(InputBox("Nummer des Tisches, der gelöscht werden soll", "Tisch löschen"))
+        If mNummer = "" Then Exit Sub
+        If MsgBox("Tisch " & mNummer & " löschen ?", vbQuestion + vbYesNo, "Tisch löschen") <> vbYes Then Exit Sub
+        Using mCon As New System.Data.SqlClient.SqlConnection(DatabaseSQLConnect)
+            Dim mCmd As New System.Data.SqlClient.SqlCommand("Delete from StammdatenTische where Tisch_Raum_ID=@Raum and Tisch_Nummer=@Nummer", mCon)
+            mCmd.Parameters.AddWithValue("@Raum", CLng(tab_Räume.SelectedTab.Tag))
+            mCmd.Parameters.AddWithValue("@Nummer", mNummer)
+            mCon.Open()
+            If mCmd.ExecuteNonQuery() = 0 Then MsgBox("Tisch " & mNummer & " nicht gefunden", vbInformation)
+        End Using
+        SetLog("Deleted table " & mNummer)
+        ReloadRäumeUndTische()
+    End Sub
+
+    Private Sub frm_Main_Resize(sender As Object, e As EventArgs) Handles Me.Resize, Me.Shown
+        ' Before the form is shown its controls are not yet scaled to the screen.
+        If Me.Visible = False Or Me.WindowState = FormWindowState.Minimized Then Exit Sub
+        Dim mRechts As Control() = {cal_Month, bx_Reservierzeit, bx_Auslastung, cmd_NeueReservierung}
+        Dim mVerschieben As Integer = Me.ClientSize.Width - 8 - mRechts.Max(Function(c) c.Right)
+        For Each c In mRechts
+            c.Left += mVerschieben
+        Next
+        SplitContainer1.Width = Math.Max(100, mRechts.Min(Function(c) c.Left) - SplitContainer1.Left - 8)
+    End Sub
+
+    Private Sub frm_Main_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        If mCallClient IsNot Nothing Then mCallClient.Close()
+        For Each mForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If TypeOf mForm Is frm_Webserver Then mForm.Close()
+        Next
+    End Sub
+
+    Private Sub tim_CheckResize_Tick(sender As Object, e As EventArgs) Handles tim_CheckResize.Tick
+        tim_CheckResize.Enabled = False
+        SaveINISetting("Reservierungsplan", "SplitterDistance", SplitContainer1.SplitterDistance)
+    End Sub
+
+    Private Sub tim_CheckUpdate_Tick(sender As Object, e As EventArgs) Handles tim_CheckUpdate.Tick
+        If CheckForUpdate(True) Then
+            SetLog("Es ist ein Update verfügbar")
+            Show_not_App("Es ist ein Update verfügbar", ToolTipIcon.Info)
+        End If
+    End Sub
+
+    Private Sub tim_MouseMove_Tick(sender As Object, e As EventArgs) Handles tim_MouseMove.Tick
+        If MouseCursor = Cursor.Position.ToString Then
+            MouseNotMoveCounter += 1
+        Else
+            MouseCursor = Cursor.Position.ToString
+            MouseCursorLastMovement = Now
+            MouseNotMoveCounter = 0
+        End If
+        MouseNotMove = MouseNotMoveCounter >= MouseNotMovCounterMax
+        If MouseNotMove And TimeOfDay >= TimeValue(AutoBackupTime) And mLastBackup < Today Then
+            mLastBackup = Today
+            SetLog("Automatic backup after " & DateDiff(DateInterval.Minute, MouseCursorLastMovement, Now) & " minutes without mouse movement")
+            DatabaseBackup(True)
+        End If
+    End Sub
+
     <System.Diagnostics.DebuggerNonUserCode()>
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try

@@ -1,4 +1,4 @@
-﻿Imports System.Data.SqlClient
+Imports System.Data.SqlClient
 Imports System.Environment
 Imports System.DateTime
 Imports System.Drawing.Printing

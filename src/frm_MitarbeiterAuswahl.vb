@@ -1,4 +1,4 @@
-﻿Public Class frm_MitarbeiterAuswahl
+Public Class frm_MitarbeiterAuswahl
     Inherits System.Windows.Forms.Form
     Public Kunde_ID As Long = 0
     Friend WithEvents lis_Mitarbeiter As New ListBox

@@ -1,4 +1,4 @@
-﻿Imports System.Runtime.Serialization.Formatters.Binary
+Imports System.Runtime.Serialization.Formatters.Binary
 Imports Microsoft.VisualBasic
 Imports System.DateTime
 Imports System.Environment

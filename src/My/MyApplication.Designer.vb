@@ -17,7 +17,13 @@ Namespace My
         
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>  _
         Protected Overrides Sub OnCreateMainForm()
-            Me.MainForm = My.Forms.frm_Main
+            If Me.CommandLineArgs.Contains("/update") Then
+                ' frm_Update works on the database that the main window's start has set up.
+                ConnectStringADO = GetINISetting("Reservierungsplan", "DatabaseConnect").Replace("@@DatabaseName@@", GetINISetting("Reservierungsplan", "DatabaseName")).Replace("@@DataSource@@", GetINISetting("Reservierungsplan", "DataSource")).Replace("@@DatabasePassword@@", GetINISetting("Reservierungsplan", "DatabasePassword"))
+                Me.MainForm = My.Forms.frm_Update
+            Else
+                Me.MainForm = My.Forms.frm_Main
+            End If
         End Sub
     End Class
 End Namespace
