@@ -411,7 +411,7 @@ Public Class frm_Webserver
             ' invoke the method on the UI thread,
             ' as the current thread is not allowed
             ' to update the UI (controls).
-            Invoke(New updateListBoxHandler(AddressOf UpdateListBox), {msg})
+            BeginInvoke(New updateListBoxHandler(AddressOf UpdateListBox), {msg})
         Else
             SetLog(msg)
         End If

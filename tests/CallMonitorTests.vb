@@ -1,6 +1,7 @@
 Imports Reservierungsplan
 
 ' The Fritz!Box call monitor lines and the last call that a new booking takes its phone number from.
+<Collection("Program")>
 Public Class CallMonitorTests
     <Fact>
     Public Sub LinesOtherThanRingAreNotStored()

@@ -2,6 +2,7 @@ Imports Reservierungsplan
 
 ' Bookings, guests, sums and calls through the program's own classes against the SQL Server
 ' stand-in and the database script.
+<Collection("Program")>
 Public Class DatabaseTests
     Public Sub New()
         TestDatabase.Use()

@@ -1,0 +1,56 @@
+Imports Reservierungsplan
+
+' The main window's jobs, run on the started program.
+<Collection("Program")>
+Public Class MainWindowTests
+    Public Sub New()
+        TestProgram.Start()
+    End Sub
+
+    <Fact>
+    Public Sub StartDrawsTheRoomsAndTables()
+        OnUi(Sub()
+                 Assert.False(StartInit)
+                 Assert.Equal("Gastraum", Main.tab_Räume.TabPages(0).Text)
+                 Assert.Equal(3, Main.tab_Räume.TabPages(0).Controls.Cast(Of Control).Count(Function(c) c.Name.StartsWith("Tisch")))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NewBookingFromTheFormIsSaved()
+        Dim Id As Long
+        OnUi(Sub()
+                 Dim Form As New frm_NeuerTermin With {.Termin_Neu = True, .FormOpener = Main, .StandardDatum = #6/1/2031 7:00:00 PM#, .Mitarbeiter_ID = 1}
+                 Form.Show()
+                 Form.txt_BlendDate.Visible = False
+                 Form.txt_Gastname.Text = "Becker"
+                 Form.com_Anzahl.Text = "4"
+                 Form.txt_Tisch_ID.Text = "2"
+                 Form.txt_Bemerkung.Text = "Geburtstag"
+                 Id = Form.Termin_ID
+                 Form.cmd_Speichern.PerformClick()
+             End Sub)
+        Dim Saved As New Termin
+        Saved.LoadTerminWithID(Id)
+        Assert.Equal(#6/1/2031 7:00:00 PM#, Saved.Termin_VonDatumUhrzeit)
+        Assert.Equal("Becker", Saved.Termin_FreierGastname)
+        Assert.Equal(4L, Saved.Termin_Anzahl_Personen)
+        Assert.Equal("2", Saved.Termin_Tischcollection)
+        Assert.Equal("Geburtstag", Saved.Termin_Bemerkung)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingTheBookingFormWithoutSavingLeavesNoDraft()
+        Dim Id As Long
+        OnUi(Sub()
+                 Dim Form As New frm_NeuerTermin With {.Termin_Neu = True, .FormOpener = Main, .StandardDatum = #6/2/2031 7:00:00 PM#, .Mitarbeiter_ID = 1}
+                 Form.Show()
+                 Id = Form.Termin_ID
+                 Form.cmd_Abbrechen.PerformClick()
+             End Sub)
+        Dim Draft As New Termin
+        Draft.LoadTerminWithID(Id)
+        Assert.True(Id > 0)
+        Assert.Equal(0L, Draft.Termin_ID)
+    End Sub
+End Class
