@@ -53,4 +53,23 @@ Public Class MainWindowTests
         Assert.True(Id > 0)
         Assert.Equal(0L, Draft.Termin_ID)
     End Sub
+
+    <Fact>
+    Public Sub DroppedDocumentIsStoredAndReadBack()
+        Dim Booking = Book(#6/3/2031 7:00:00 PM#, 2, "")
+        Dim File = IO.Path.Combine(IO.Path.GetTempPath(), "Speisekarte.txt")
+        IO.File.WriteAllText(File, "Menü zum Fest")
+        Dim Copy As String = ""
+        OnUi(Sub()
+                 Dim Form As New frm_Dokumente With {.Termin_ID = Booking.Termin_ID}
+                 Form.Show()
+                 Dim Data As New DataObject(DataFormats.FileDrop, New String() {File})
+                 Dim Drop = GetType(frm_Dokumente).GetMethod("grid_Dokumente_DragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                 Drop.Invoke(Form, {Form.grid_Dokumente, New DragEventArgs(Data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+                 Assert.Equal(1, Form.grid_Dokumente.Rows.Count)
+                 Copy = Form.ReceiveDokument(Form.grid_Dokumente.Rows(0).Cells(0).Value)
+                 Form.Close()
+             End Sub)
+        Assert.Equal("Menü zum Fest", IO.File.ReadAllText(Copy))
+    End Sub
 End Class

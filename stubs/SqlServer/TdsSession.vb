@@ -191,6 +191,8 @@ Public Class TdsSession
     End Function
 
     Private Sub Execute(Text As String, Parameters As List(Of SqliteParameter), IsRpc As Boolean)
+        ' SqlClient appends its browse mode settings to the statement without a separator.
+        Text = System.Text.RegularExpressions.Regex.Replace(Text, "\s+(SET\s+(FMTONLY|NO_BROWSETABLE)\s+(ON|OFF))", ";$1", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
         Dim Statements = SqlTranslator.SplitStatements(Text)
         Dim Total As Long = 0
         Dim Failed = False
@@ -321,7 +323,7 @@ Public Class TdsSession
         Output.Write(CByte(&H81)) : Output.Write(CUShort(Count))
         For I = 0 To Count - 1
             Dim Flags As UShort = 1
-            If Schema IsNot Nothing AndAlso Convert.ToString(Schema.Rows(I)("BaseColumnName")) <> "" Then Flags = Flags Or CUShort(4)
+            If Schema IsNot Nothing AndAlso Convert.ToString(Schema.Rows(I)("BaseColumnName")) <> "" Then Flags = Flags Or CUShort(8)
             If Schema IsNot Nothing AndAlso Schema.Rows(I)("IsAutoIncrement") IsNot DBNull.Value AndAlso CBool(Schema.Rows(I)("IsAutoIncrement")) Then Flags = CUShort(&H11)
             Output.Write(0) : Output.Write(Flags)
             TdsValues.WriteTypeInfo(Output, Types(I), Collation)
