@@ -72,4 +72,20 @@ Public Class MainWindowTests
              End Sub)
         Assert.Equal("Menü zum Fest", IO.File.ReadAllText(Copy))
     End Sub
+
+    <Fact>
+    Public Sub BookingListFiltersByDayTableAndSearchAndColoursLunchAndEvening()
+        Book(#7/1/2031 7:00:00 PM#, 2, "1", "Kaiser")
+        Book(#7/1/2031 12:00:00 PM#, 5, "", "Mayer")
+        Book(#7/2/2031 7:00:00 PM#, 3, "2", "Lorenz")
+        Dim Names = Function(List As DataSet) List.Tables(0).Rows.Cast(Of DataRow).Select(Function(Row) CStr(Row("Name"))).ToArray()
+        OnUi(Sub()
+                 Assert.Equal({"Mayer", "Kaiser"}, Names(Main.LoadTerminTabelle("", 0, 0, #7/1/2031#, 0, True, 0, True, False, False)))
+                 Assert.Equal(Color.Yellow, Main.grid_Termine.Rows(0).DefaultCellStyle.BackColor)
+                 Assert.Equal(Color.LightGreen, Main.grid_Termine.Rows(1).DefaultCellStyle.BackColor)
+                 Assert.Equal({"Mayer"}, Names(Main.LoadTerminTabelle("", 0, 2, #7/1/2031#, 0, True, 0, True, False, False)))
+                 Assert.Equal({"Lorenz"}, Names(Main.LoadTerminTabelle("lorenz", 0, 0, Date.MinValue, 0, False, 0, False, False, False)))
+                 Assert.Equal({"Mayer", "Kaiser", "Lorenz"}, Names(Main.LoadTerminTabelle("", 0, 0, #7/1/2031#, 0, True, 0, False, False, True)))
+             End Sub)
+    End Sub
 End Class
