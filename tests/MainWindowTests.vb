@@ -60,6 +60,7 @@ Public Class MainWindowTests
         Dim File = IO.Path.Combine(IO.Path.GetTempPath(), "Speisekarte.txt")
         IO.File.WriteAllText(File, "Menü zum Fest")
         Dim Copy As String = ""
+        Dim Id As Long
         OnUi(Sub()
                  Dim Form As New frm_Dokumente With {.Termin_ID = Booking.Termin_ID}
                  Form.Show()
@@ -67,10 +68,15 @@ Public Class MainWindowTests
                  Dim Drop = GetType(frm_Dokumente).GetMethod("grid_Dokumente_DragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                  Drop.Invoke(Form, {Form.grid_Dokumente, New DragEventArgs(Data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
                  Assert.Equal(1, Form.grid_Dokumente.Rows.Count)
-                 Copy = Form.ReceiveDokument(Form.grid_Dokumente.Rows(0).Cells(0).Value)
+                 Id = Form.grid_Dokumente.Rows(0).Cells(0).Value
+                 Copy = Form.ReceiveDokument(Id)
                  Form.Close()
              End Sub)
         Assert.Equal("Menü zum Fest", IO.File.ReadAllText(Copy))
+        ' The web interface hands out the same document by its link.
+        Using Client As New Net.WebClient
+            Assert.StartsWith("Menü zum Fest", Text.Encoding.UTF8.GetString(Client.DownloadData("http://127.0.0.1:9090/web/Speisekarte.txt?DID=" & Id)))
+        End Using
     End Sub
 
     <Fact>

@@ -33,7 +33,8 @@ Public Module TestProgram
     End Sub
 End Module
 
-' Closes the started main window after the last test, which ends the web server's thread.
+' Closes the web server window after the last test, which ends the web server's thread, and
+' ends the message loop, so that the test run can end.
 <CollectionDefinition("Program")>
 Public Class ProgramCollection
     Implements ICollectionFixture(Of ProgramFixture)
@@ -43,6 +44,12 @@ Public Class ProgramFixture
     Implements IDisposable
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If TestProgram.Main IsNot Nothing Then OnUi(Sub() TestProgram.Main.Close())
+        If TestProgram.Main Is Nothing Then Return
+        OnUi(Sub()
+                 For Each Server In Application.OpenForms.OfType(Of frm_Webserver).ToArray()
+                     Server.Close()
+                 Next
+                 Application.ExitThread()
+             End Sub)
     End Sub
 End Class
