@@ -31,6 +31,6 @@ Partial Public NotInheritable Class SplashScreen1
 
     Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         ' The link text itself is started, so it must stay a full URL.
-        System.Diagnostics.Process.Start(LinkLabel1.Text)
+        OpenShellfile(LinkLabel1.Text, True)
     End Sub
 End Class

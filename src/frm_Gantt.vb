@@ -10,6 +10,13 @@ Public Class frm_Gantt
     End Sub
 
     Private Sub frm_Gantt_Load(sender As Object, e As EventArgs) Handles Me.Load
-        web_Gantt.Navigate("http://localhost:9090/web/indexgantt.htm?date=" & Format(frm_Main.pick_Temin.Value, "dd.MM.yyyy"))
+        Dim mUrl As String = "http://localhost:9090/web/indexgantt.htm?date=" & Format(frm_Main.pick_Temin.Value, "dd.MM.yyyy")
+        If Type.GetType("Mono.Runtime") Is Nothing Then
+            web_Gantt.Navigate(mUrl)
+        Else
+            ' Mono's WebBrowser has no browser engine, so the desktop's browser shows the page.
+            OpenShellfile(mUrl, True)
+            BeginInvoke(New MethodInvoker(AddressOf Close))
+        End If
     End Sub
 End Class

@@ -484,7 +484,7 @@ ErrorHandler:
     End Sub
 
     Private Sub HilfeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles HilfeToolStripMenuItem.Click
-        System.Diagnostics.Process.Start(SplashScreen1.LinkLabel1.Text)
+        OpenShellfile(SplashScreen1.LinkLabel1.Text, True)
     End Sub
 
     Private Sub EinstellungenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EinstellungenToolStripMenuItem.Click
@@ -494,7 +494,7 @@ ErrorHandler:
     End Sub
 
     Private Sub lbl_Webserver_Click(sender As Object, e As EventArgs) Handles lbl_Webserver.Click
-        If WebserverAccessUrl <> "" Then System.Diagnostics.Process.Start(WebserverAccessUrl)
+        If WebserverAccessUrl <> "" Then OpenShellfile(WebserverAccessUrl, True)
     End Sub
 
     Private Sub lbl_CallMonitor_Click(sender As Object, e As EventArgs) Handles lbl_CallMonitor.Click

@@ -461,7 +461,7 @@ Public Class frm_Webserver
     End Sub
 
     Private Sub Lbl_Link_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lbl_Link.LinkClicked
-        System.Diagnostics.Process.Start(WebserverAccessUrl)
+        OpenShellfile(WebserverAccessUrl, True)
     End Sub
 
     Private Sub frm_Webserver_Closing(sender As Object, e As CancelEventArgs) Handles Me.Closing
