@@ -196,7 +196,7 @@ Public Class frm_Zeiterfassung
         ElseIf IsDate(grid_Zeiterfassung.Rows(grid_Zeiterfassung.SelectedCells(0).RowIndex).Cells(grid_Zeiterfassung.SelectedCells(0).ColumnIndex).Value) And grid_Zeiterfassung.SelectedCells(0).ColumnIndex + 1 < 4 Then
             ' With Von filled and Bis empty, the stamp goes to the next column: Von at index 2
             ' moves the selection to Bis at index 3.
-            grid_Zeiterfassung.Rows(grid_Zeiterfassung.SelectedCells(0).RowIndex).Cells(grid_Zeiterfassung.SelectedCells(0).ColumnIndex + 1).Selected = True
+            grid_Zeiterfassung.CurrentCell = grid_Zeiterfassung.Rows(grid_Zeiterfassung.SelectedCells(0).RowIndex).Cells(grid_Zeiterfassung.SelectedCells(0).ColumnIndex + 1)
             ZeitEintragen()
         End If
 

@@ -94,4 +94,25 @@ Public Class MainWindowTests
                  Assert.Equal({"Mayer", "Kaiser", "Lorenz"}, Names(Main.LoadTerminTabelle("", 0, 0, #7/1/2031#, 0, True, 0, False, False, True)))
              End Sub)
     End Sub
+
+    <Fact>
+    Public Sub WorkingTimeIsStampedIntoVonThenBisAndTotalled()
+        OnUi(Sub()
+                 Dim Form As New frm_Zeiterfassung With {.Mitarbeiter_ID = 1}
+                 Form.Show()
+                 Form.cmd_Neu.PerformClick()
+                 Dim Grid = Form.grid_Zeiterfassung
+                 Grid.CurrentCell = Grid.Rows(0).Cells("Von")
+                 Form.DateTimePicker1.Value = Today.AddHours(8)
+                 Form.cmd_Stempeln.PerformClick()
+                 Form.DateTimePicker1.Value = Today.AddHours(16.5)
+                 Form.cmd_Stempeln.PerformClick()
+                 Form.cmd_Aktualisieren.PerformClick()
+                 Assert.Equal(Today.AddHours(8), CDate(Grid.Rows(0).Cells("Von").Value))
+                 Assert.Equal(Today.AddHours(16.5), CDate(Grid.Rows(0).Cells("Bis").Value))
+                 Assert.Equal(510, CInt(Grid.Rows(0).Cells("Minuten").Value))
+                 Assert.StartsWith("08:30", Form.lbl_ZeitDiesenMonat.Text)
+                 Form.Close()
+             End Sub)
+    End Sub
 End Class

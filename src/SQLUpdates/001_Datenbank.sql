@@ -178,4 +178,4 @@ IF NOT EXISTS (SELECT * FROM dbo.StammdatenTische) INSERT INTO dbo.StammdatenTis
 GO
 IF NOT EXISTS (SELECT * FROM dbo.Anlass) INSERT INTO dbo.Anlass (Anlass_text, Anlass_Order) VALUES ('Reservierung', 1)
 GO
-IF NOT EXISTS (SELECT * FROM dbo.Kunden WHERE Kunde_IstAdministrator = 1) INSERT INTO dbo.Kunden (Kunde_Name, Kunde_Vorname, Kunde_Nachname, Kunde_Kennwort, Kunde_AlsMitarbeiter, Kunde_IstAdministrator, Kunde_Deaktiviert) VALUES ('Administrator, ', '', 'Administrator', 'admin', 1, 1, 0)
+IF NOT EXISTS (SELECT * FROM dbo.Kunden WHERE Kunde_IstAdministrator = 1) INSERT INTO dbo.Kunden (Kunde_Angelegt_Am, Kunde_Name, Kunde_Vorname, Kunde_Nachname, Kunde_Kennwort, Kunde_AlsMitarbeiter, Kunde_IstAdministrator, Kunde_Deaktiviert) VALUES (GETDATE(), 'Administrator', '', 'Administrator', 'admin', 1, 1, 0)
