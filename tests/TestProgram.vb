@@ -27,6 +27,38 @@ Public Module TestProgram
         Return Main
     End Function
 
+    ''' <summary>
+    ''' Answers the next modal dialogs on the UI thread, one answer each: the text for an input
+    ''' box (confirmed with its OK button), or the caption of the button to press.
+    ''' </summary>
+    Public Sub Answer(ParamArray Answers As String())
+        Dim Pending As New Queue(Of String)(Answers)
+        Dim Poll As New Timer With {.Interval = 200}
+        AddHandler Poll.Tick, Sub()
+                                  Dim Dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.Modal AndAlso F.Visible)
+                                  If Dialog Is Nothing Then Return
+                                  Dim Reply = Pending.Dequeue()
+                                  Dim Controls = AllControls(Dialog)
+                                  Dim Box = Controls.OfType(Of TextBox).FirstOrDefault()
+                                  If Box IsNot Nothing Then
+                                      Box.Text = Reply
+                                      Reply = "OK"
+                                  End If
+                                  Controls.OfType(Of Button).First(Function(B) B.Text = Reply).PerformClick()
+                                  If Pending.Count = 0 Then Poll.Stop()
+                              End Sub
+        Poll.Start()
+    End Sub
+
+    Private Function AllControls(Parent As Control) As List(Of Control)
+        Dim Found As New List(Of Control)
+        For Each Child As Control In Parent.Controls
+            Found.Add(Child)
+            Found.AddRange(AllControls(Child))
+        Next
+        Return Found
+    End Function
+
     ''' <summary>Runs the action on the program's UI thread.</summary>
     Public Sub OnUi(Action As Action)
         Main.Invoke(Action)

@@ -1,0 +1,79 @@
+Imports Reservierungsplan
+
+' Design mode's rooms and tables, the backup and restore, and the update check, run on the
+' started program.
+<Collection("Program")>
+Public Class DesignAndMaintenanceTests
+    Public Sub New()
+        TestProgram.Start()
+    End Sub
+
+    Private Shared Function Click(Item As ToolStripMenuItem) As Boolean
+        Item.PerformClick()
+        Return True
+    End Function
+
+    <Fact>
+    Public Sub RoomAndTableAreAddedAndDeletedFromTheMenu()
+        OnUi(Sub()
+                 Answer("Wintergarten")
+                 Click(Main.mnu_NeuerRaum)
+                 Dim Room = Main.tab_Räume.TabPages.Cast(Of TabPage).Single(Function(T) T.Text = "Wintergarten")
+                 Main.tab_Räume.SelectedTab = Room
+                 Answer("W1")
+                 Click(Main.mnu_NeuerTisch)
+                 Assert.Equal("Wintergarten", Main.tab_Räume.SelectedTab.Text)
+                 Dim Table = Main.tab_Räume.SelectedTab.Controls.Cast(Of Control).Single(Function(C) C.Name.StartsWith("Tisch"))
+                 Assert.Equal("W1", Table.Text)
+                 Assert.Equal(StandardGästezahl, New Tische(CLng(Table.Tag)).Tisch_MaxPersonen)
+                 Answer("W1", "Yes")
+                 Click(Main.mnu_LöschenTisch)
+                 Assert.Empty(Main.tab_Räume.SelectedTab.Controls.Cast(Of Control).Where(Function(C) C.Name.StartsWith("Tisch")))
+                 Answer("Yes")
+                 Click(Main.mnu_LöschenRaum)
+                 Assert.DoesNotContain("Wintergarten", Main.tab_Räume.TabPages.Cast(Of TabPage).Select(Function(T) T.Text))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BackupIsWrittenAndRestoredAtStart()
+        Book(#9/1/2031 7:00:00 PM#, 2, "", "Gesichert")
+        DatabaseBackup(True)
+        Dim Backup = New IO.DirectoryInfo(DatabaseBackupPath.Replace("\", "/")).GetFiles("*.bak").OrderBy(Function(F) F.LastWriteTime).Last()
+        Dim Later = Book(#9/2/2031 7:00:00 PM#, 2, "", "Danach")
+        DatabaseRestore(Backup.FullName, True)
+        Dim Restored As New Termin
+        Restored.LoadTerminWithID(Later.Termin_ID)
+        Assert.Equal(0L, Restored.Termin_ID)
+        Dim Names As New List(Of String)
+        OnUi(Sub() Names.AddRange(Main.LoadTerminTabelle("", 0, 0, #9/1/2031#, 0, True, 0, True, False, False).Tables(0).Rows.Cast(Of DataRow).Select(Function(R) CStr(R("Name")))))
+        Assert.Contains("Gesichert", Names)
+    End Sub
+
+    <Fact>
+    Public Sub UpdateCheckComparesTheServedVersion()
+        Dim Served = "19"
+        Using Server As New Net.HttpListener
+            Server.Prefixes.Add("http://127.0.0.1:8765/")
+            Server.Start()
+            Dim Serve = Sub()
+                            Dim Context = Server.GetContext()
+                            Dim Body = Text.Encoding.ASCII.GetBytes(Served & vbCrLf & "http://127.0.0.1:8765/Setup.exe" & vbCrLf)
+                            Context.Response.OutputStream.Write(Body, 0, Body.Length)
+                            Context.Response.Close()
+                        End Sub
+            URLUpdatePath = "http://127.0.0.1:8765/Version.txt"
+            Dim Request = Threading.Tasks.Task.Run(Serve)
+            Dim Same As Boolean
+            OnUi(Sub() Same = Main.CheckForUpdate(True))
+            Request.Wait()
+            Served = "20"
+            Request = Threading.Tasks.Task.Run(Serve)
+            Dim Newer As Boolean
+            OnUi(Sub() Newer = Main.CheckForUpdate(True))
+            Request.Wait()
+            Assert.False(Same)
+            Assert.True(Newer)
+        End Using
+    End Sub
+End Class
