@@ -801,9 +801,9 @@ Fehler:
                 'Use whatever property Or format opts you want here.
                 If grid_Tmp.Rows(rowIndex).IsNewRow = False Then
                     If grid_Tmp.Columns(colIndex).Visible = mShowHiddenColumns Then
-                        values(colIndex) = grid_Tmp.Item(colIndex, rowIndex).Value.ToString
+                        values(colIndex) = Convert.ToString(grid_Tmp.Item(colIndex, rowIndex).Value)
                     Else
-                        values(ColumnsVisibleCount) = grid_Tmp.Item(colIndex, rowIndex).Value.ToString
+                        values(ColumnsVisibleCount) = Convert.ToString(grid_Tmp.Item(colIndex, rowIndex).Value)
                         ColumnsVisibleCount = ColumnsVisibleCount + 1
                     End If
                 End If
@@ -814,7 +814,7 @@ Fehler:
         Next
 
         System.IO.File.WriteAllText(FileName, sb.ToString)
-        Process.Start(FileName)
+        OpenShellfile(FileName, True)
 
     End Function
 

@@ -1,0 +1,103 @@
+Imports Reservierungsplan
+
+' Changing and cancelling bookings, guests linked by their #ID, the guest list, the booking
+' list's CSV export and the administrator's password, run on the started program.
+<Collection("Program")>
+Public Class BookingAndGuestTests
+    Public Sub New()
+        TestProgram.Start()
+    End Sub
+
+    Private Shared Function EditForm(Booking As Termin) As frm_NeuerTermin
+        Dim Form As New frm_NeuerTermin With {.Termin_Neu = False, .FormOpener = Main, .Termin_ID = Booking.Termin_ID, .Mitarbeiter_ID = 1}
+        Form.Show()
+        Return Form
+    End Function
+
+    <Fact>
+    Public Sub ChangedBookingIsSaved()
+        Dim Booking = Book(#10/1/2031 7:00:00 PM#, 2, "1", "Fischer")
+        OnUi(Sub()
+                 Dim Form = EditForm(Booking)
+                 Form.com_Anzahl.Text = "6"
+                 Form.txt_Bemerkung.Text = "Fensterplatz"
+                 Form.cmd_Speichern.PerformClick()
+             End Sub)
+        Dim Changed As New Termin
+        Changed.LoadTerminWithID(Booking.Termin_ID)
+        Assert.Equal(6L, Changed.Termin_Anzahl_Personen)
+        Assert.Equal("Fensterplatz", Changed.Termin_Bemerkung)
+        Assert.Equal("Fischer", Changed.Termin_FreierGastname)
+    End Sub
+
+    <Fact>
+    Public Sub CancelledBookingIsDeleted()
+        Dim Booking = Book(#10/2/2031 7:00:00 PM#, 2, "1", "Storno")
+        OnUi(Sub() EditForm(Booking).cmd_Storno.PerformClick())
+        Dim Cancelled As New Termin
+        Cancelled.LoadTerminWithID(Booking.Termin_ID)
+        Assert.Equal(0L, Cancelled.Termin_ID)
+    End Sub
+
+    <Fact>
+    Public Sub GuestPickedWithItsIdIsLinkedToTheBooking()
+        Dim Guest As New Kunde(True)
+        Guest.Nachname = "Hoffmann"
+        Guest.Vorname = "Jan"
+        Guest.Save()
+        Dim Id As Long
+        OnUi(Sub()
+                 Dim Form As New frm_NeuerTermin With {.Termin_Neu = True, .FormOpener = Main, .StandardDatum = #10/3/2031 7:00:00 PM#, .Mitarbeiter_ID = 1}
+                 Form.Show()
+                 Form.txt_BlendDate.Visible = False
+                 Form.com_Anzahl.Text = "2"
+                 Form.txt_Gastname.Text = "Hoffmann, Jan 12345 Berlin #" & Guest.Kunden_ID & "#"
+                 Id = Form.Termin_ID
+                 Form.cmd_Speichern.PerformClick()
+             End Sub)
+        Dim Saved As New Termin
+        Saved.LoadTerminWithID(Id)
+        Assert.Equal(Guest.Kunden_ID, Saved.Termin_Kunde_ID)
+        Assert.Equal("", Saved.Termin_FreierGastname)
+    End Sub
+
+    <Fact>
+    Public Sub GuestDeletedFromTheGuestListIsGone()
+        Dim Guest As New Kunde(True)
+        Guest.Nachname = "Zuletzt"
+        Guest.Save()
+        OnUi(Sub()
+                 Dim List As New frm_KundeSuche
+                 List.Show()
+                 List.KundenTabelle("Zuletzt")
+                 Assert.Equal(1, List.grid_Kunde.Rows.Count)
+                 List.cmd_Löschen.PerformClick()
+                 Assert.Equal(0, List.grid_Kunde.Rows.Count)
+                 List.Close()
+             End Sub)
+        Dim Deleted As New Kunde
+        Deleted.LoadKundeWithID(Guest.Kunden_ID)
+        Assert.Equal(0L, Deleted.Kunden_ID)
+    End Sub
+
+    <Fact>
+    Public Sub BookingListIsExportedAsCsv()
+        Book(#10/4/2031 7:00:00 PM#, 3, "2", "Export")
+        Dim Before = Now.AddSeconds(-1)
+        OnUi(Sub()
+                 Main.LoadTerminTabelle("", 0, 0, #10/4/2031#, 0, True, 0, True, False, False)
+                 Main.ToolStripMenuItem1.PerformClick()
+             End Sub)
+        Dim Csv = New IO.DirectoryInfo(IO.Path.Combine(GetAppPath(), "tmp")).GetFiles("*Reservierungen.csv").Where(Function(F) F.LastWriteTime >= Before).Single()
+        Assert.Contains("Export", IO.File.ReadAllText(Csv.FullName))
+    End Sub
+
+    <Fact>
+    Public Sub OnlyTheAdministratorsPasswordOpensTheAdministration()
+        TestDatabase.Use()
+        Assert.True(IsKennwortAdminKennwort("admin"))
+        Assert.True(IsKennwortAdminKennwort("ADMIN"))
+        Assert.False(IsKennwortAdminKennwort("falsch"))
+        Assert.False(IsKennwortAdminKennwort(""))
+    End Sub
+End Class
