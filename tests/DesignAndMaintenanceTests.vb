@@ -76,4 +76,27 @@ Public Class DesignAndMaintenanceTests
             Assert.True(Newer)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub UpdateWindowRebuildsTheTablesOfOldBookings()
+        ' The rebuild replaces every booking's tables, so the database is put back afterwards.
+        DatabaseBackup(True)
+        Dim Backup = New IO.DirectoryInfo(DatabaseBackupPath.Replace("\", "/")).GetFiles("*.bak").OrderBy(Function(F) F.LastWriteTime).Last()
+        SendSQL("insert into Termine (Termin_GUID,Termin_Angelegt_Am,Termin_VonDatumUhrzeit,Termin_Raum_ID,Termin_Tisch_ID,Termin_TischCollection,Termin_Anzahl_Personen) values ('alt','01.10.2031 10:00:00','01.11.2031 19:00:00',1,2,'3',4)")
+        Dim Old = ReceiveSQL("select Termin_ID from Termine where Termin_GUID='alt'").Fields("Termin_ID").Value
+        Try
+            OnUi(Sub()
+                     Dim Form As New frm_Update
+                     Form.Show()
+                     Answer("OK")
+                     Form.cmd_TiescheTabelleErstellen.PerformClick()
+                     Form.Hide()
+                 End Sub)
+            Dim Rebuilt As New Termin
+            Rebuilt.LoadTerminWithID(Old)
+            Assert.Equal("2,3", Rebuilt.Termin_Tischcollection)
+        Finally
+            DatabaseRestore(Backup.FullName, True)
+        End Try
+    End Sub
 End Class
