@@ -100,4 +100,26 @@ Public Class BookingAndGuestTests
         Assert.False(IsKennwortAdminKennwort("falsch"))
         Assert.False(IsKennwortAdminKennwort(""))
     End Sub
+
+    <Fact>
+    Public Sub NewEmployeeWithPasswordAndAdministratorFlagIsSaved()
+        Dim Id As Long
+        OnUi(Sub()
+                 Dim Form As New frm_Kunden With {.Kunde_Neu = True, .AlsMitarbeiter = 1}
+                 Form.Show()
+                 Form.txt_Nachname.Text = "Koch"
+                 Form.txt_Vorname.Text = "Lena"
+                 Form.txt_Kennwort.Text = "lena1"
+                 Form.ch_IstAdministrator.Checked = True
+                 Form.cmd_OK.PerformClick()
+                 Id = Form.Kunde_ID
+                 Form.Close()
+             End Sub)
+        Dim Employee As New Kunde
+        Employee.LoadKundeWithID(Id)
+        Assert.Equal("Koch, Lena", Employee.Name)
+        Assert.Equal(1, Employee.AlsMitarbeiter)
+        Assert.Equal(1, Employee.KundeIstAdministrator)
+        Assert.True(IsKennwortAdminKennwort("lena1"))
+    End Sub
 End Class
