@@ -99,4 +99,20 @@ Public Class DesignAndMaintenanceTests
             DatabaseRestore(Backup.FullName, True)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub TableResizedInDesignModeKeepsItsPlace()
+        OnUi(Sub()
+                 Answer("admin")
+                 Main.ch_DesignMode.PerformClick()
+                 Assert.True(Main.ch_DesignMode.Checked)
+                 Dim Table = Main.tab_Räume.TabPages(0).Controls.Cast(Of Control).First(Function(C) C.Name.StartsWith("Tisch"))
+                 Table.Bounds = New Rectangle(300, 200, 120, 90)
+                 Answer("admin")
+                 Main.ch_DesignMode.PerformClick()
+                 Assert.False(Main.ch_DesignMode.Checked)
+                 Dim Kept As New Tische(CLng(Table.Tag))
+                 Assert.Equal({300L, 200L, 120L, 90L}, {Kept.Tisch_Pos_Left, Kept.Tisch_Pos_Top, Kept.Tisch_Pos_Width, Kept.Tisch_Pos_Height})
+             End Sub)
+    End Sub
 End Class
