@@ -115,4 +115,20 @@ Public Class DesignAndMaintenanceTests
                  Assert.Equal({300L, 200L, 120L, 90L}, {Kept.Tisch_Pos_Left, Kept.Tisch_Pos_Top, Kept.Tisch_Pos_Width, Kept.Tisch_Pos_Height})
              End Sub)
     End Sub
+
+    <Fact>
+    Public Sub SettingsWindowStoresTheLunchAndEveningHours()
+        OnUi(Sub()
+                 Dim Form As New frm_Einstellungen
+                 Form.Show()
+                 Form.num_MittagVon.Value = 12
+                 Form.num_AbendsBis.Value = 23
+                 Form.cmd_OK.PerformClick()
+             End Sub)
+        Dim Stored As New Settings
+        Assert.Equal({"12", "15", "16", "23"}, {Stored.Settings_Zeitraum_Mittag_von, Stored.Settings_Zeitraum_Mittag_bis, Stored.Settings_Zeitraum_Abends_von, Stored.Settings_Zeitraum_Abends_bis})
+        mySettings.Settings_Zeitraum_Mittag_von = "11"
+        mySettings.Settings_Zeitraum_Abends_bis = "22"
+        mySettings.Save()
+    End Sub
 End Class
