@@ -55,4 +55,10 @@ Public Class WebTests
         Assert.Contains("description: 'Gantt-Gast<br>2 Personen", Gantt)
         Assert.Contains("begin: createDate('18:00'), end: createDate('20:00')", Gantt)
     End Sub
+
+    <Fact>
+    Public Sub NewBookingRowOffersTheLastCallersNumber()
+        SaveCallMonitorLine("15.12.26 16:00:00;RING;0;0309990001;0309876;SIP0;")
+        Assert.Contains("name='LastCall' class='text' value='0309990001'", Page("index.htm?date=06.08.2031"))
+    End Sub
 End Class
