@@ -122,4 +122,22 @@ Public Class BookingAndGuestTests
         Assert.Equal(1, Employee.KundeIstAdministrator)
         Assert.True(IsKennwortAdminKennwort("lena1"))
     End Sub
+
+    <Fact>
+    Public Sub DeactivatedGuestShowsOnlyInTheDeactivatedList()
+        Dim Guest As New Kunde(True)
+        Guest.Nachname = "Ruhend"
+        Guest.KundeDeaktiviert = 1
+        Guest.Save()
+        OnUi(Sub()
+                 Dim List As New frm_KundeSuche
+                 List.Show()
+                 List.KundenTabelle("Ruhend")
+                 Assert.Equal(0, List.grid_Kunde.Rows.Count)
+                 List.cmd_Deaktiviert.PerformClick()
+                 List.KundenTabelle("Ruhend")
+                 Assert.Equal(1, List.grid_Kunde.Rows.Count)
+                 List.Close()
+             End Sub)
+    End Sub
 End Class

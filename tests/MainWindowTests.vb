@@ -55,14 +55,15 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub DroppedDocumentIsStoredAndReadBack()
+    Public Sub DroppedDocumentIsStoredReadBackAndDeleted()
         Dim Booking = Book(#6/3/2031 7:00:00 PM#, 2, "")
         Dim File = IO.Path.Combine(IO.Path.GetTempPath(), "Speisekarte.txt")
         IO.File.WriteAllText(File, "Menü zum Fest")
+        Dim Form As frm_Dokumente = Nothing
         Dim Copy As String = ""
         Dim Id As Long
         OnUi(Sub()
-                 Dim Form As New frm_Dokumente With {.Termin_ID = Booking.Termin_ID}
+                 Form = New frm_Dokumente With {.Termin_ID = Booking.Termin_ID}
                  Form.Show()
                  Dim Data As New DataObject(DataFormats.FileDrop, New String() {File})
                  Dim Drop = GetType(frm_Dokumente).GetMethod("grid_Dokumente_DragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
@@ -70,13 +71,17 @@ Public Class MainWindowTests
                  Assert.Equal(1, Form.grid_Dokumente.Rows.Count)
                  Id = Form.grid_Dokumente.Rows(0).Cells(0).Value
                  Copy = Form.ReceiveDokument(Id)
-                 Form.Close()
              End Sub)
         Assert.Equal("Menü zum Fest", IO.File.ReadAllText(Copy))
         ' The web interface hands out the same document by its link.
         Using Client As New Net.WebClient
             Assert.StartsWith("Menü zum Fest", Text.Encoding.UTF8.GetString(Client.DownloadData("http://127.0.0.1:9090/web/Speisekarte.txt?DID=" & Id)))
         End Using
+        OnUi(Sub()
+                 Form.cmd_Löschen.PerformClick()
+                 Assert.Equal(0, Form.grid_Dokumente.Rows.Count)
+                 Form.Close()
+             End Sub)
     End Sub
 
     <Fact>
