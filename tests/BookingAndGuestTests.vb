@@ -140,4 +140,25 @@ Public Class BookingAndGuestTests
                  List.Close()
              End Sub)
     End Sub
+
+    <Fact>
+    Public Sub RoomButtonBooksTheWholeRoom()
+        Dim Id As Long
+        OnUi(Sub()
+                 Main.pick_Temin.Value = #11/5/2031 7:00:00 PM#
+                 Answer("OK")
+                 CType(Main.tab_Räume.TabPages(0).Controls("RaumKomplett1"), Button).PerformClick()
+                 Dim Form = Application.OpenForms.OfType(Of frm_NeuerTermin).Single()
+                 Form.txt_BlendDate.Visible = False
+                 Form.txt_Gastname.Text = "Firmenfeier"
+                 Id = Form.Termin_ID
+                 Form.cmd_Speichern.PerformClick()
+             End Sub)
+        Dim Saved As New Termin
+        Saved.LoadTerminWithID(Id)
+        Assert.Equal("1,2,3", Saved.Termin_Tischcollection)
+        Assert.Equal(14L, Saved.Termin_Anzahl_Personen)
+        Assert.NotEqual(0L, Saved.Termin_Raumreservierung)
+        Assert.Equal(#11/5/2031 7:00:00 PM#, Saved.Termin_VonDatumUhrzeit)
+    End Sub
 End Class
