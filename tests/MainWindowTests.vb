@@ -120,4 +120,29 @@ Public Class MainWindowTests
                  Form.Close()
              End Sub)
     End Sub
+
+    <Fact>
+    Public Sub WorkingTimeOverviewFiltersByEmployeeAndYearWithTotal()
+        Dim Employee As New Kunde(True)
+        Employee.Nachname = "Zeit"
+        Employee.Vorname = "Tom"
+        Employee.AlsMitarbeiter = 1
+        Employee.Save()
+        For Each Day In {#12/1/2025#, #12/2/2025#, #12/3/2024#}
+            SendSQL("insert into Zeiterfassung (Zeiterfassung_Mitarbeiter_ID,Zeiterfassung_AngelegtAm,Zeiterfassung_DatetimeFrom,Zeiterfassung_DatetimeTo) values (" & Employee.Kunden_ID & ",'" & Day & "','" & Day.AddHours(8) & "','" & Day.AddHours(9.5) & "')")
+        Next
+        OnUi(Sub()
+                 Dim Form As New frm_ZeiterfassungUebersicht
+                 Form.Show()
+                 Form.com_Monat.SelectedItem = "Dezember"
+                 Form.com_Mitarbeiter.SelectedItem = "Zeit, Tom"
+                 Form.com_Jahr.SelectedItem = "2025"
+                 Assert.Equal(2, Form.grid_Zeiterfassung.Rows.Count)
+                 Assert.StartsWith("03:00", Form.lbl_ZeitDiesenMonat.Text)
+                 Form.com_Jahr.SelectedItem = ""
+                 Assert.Equal(3, Form.grid_Zeiterfassung.Rows.Count)
+                 Assert.StartsWith("04:30", Form.lbl_ZeitDiesenMonat.Text)
+                 Form.Close()
+             End Sub)
+    End Sub
 End Class
