@@ -145,4 +145,15 @@ Public Class MainWindowTests
                  Form.Close()
              End Sub)
     End Sub
+
+    <Fact>
+    Public Sub FloorPlanShowsTheBookedSeatsAndTheGuestInTheTooltip()
+        Book(#12/5/2031 8:00:00 PM#, 5, "3", "Tooltip-Gast")
+        OnUi(Sub()
+                 Main.TischeUpdate(#12/5/2031 8:00:00 PM#, True)
+                 Dim Table = Main.tab_Räume.TabPages(0).Controls("Tisch3")
+                 Assert.Contains("20:00 Tooltip-Gast", Main.ToolTip.GetToolTip(Table))
+                 Assert.Contains(Table.Controls.Cast(Of Control), Function(C) C.Text = "5 / 6")
+             End Sub)
+    End Sub
 End Class
