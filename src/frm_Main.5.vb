@@ -628,6 +628,8 @@ ErrorHandler:
     End Sub
 
     Private Sub tim_MouseMove_Tick(sender As Object, e As EventArgs) Handles tim_MouseMove.Tick
+        ' The timer runs from the designer on; the backup time is known once LoadSettings has run.
+        If AutoBackupTime = "" Then Exit Sub
         If MouseCursor = Cursor.Position.ToString Then
             MouseNotMoveCounter += 1
         Else

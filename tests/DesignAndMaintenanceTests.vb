@@ -135,14 +135,19 @@ Public Class DesignAndMaintenanceTests
     <Fact>
     Public Sub IdleMouseAfterTheBackupTimeMakesTheDailyBackup()
         Dim Before = Now.AddSeconds(-1)
-        AutoBackupTime = "00:00"
         mLastBackup = Today.AddDays(-1)
         Dim Tick = GetType(frm_Main).GetMethod("tim_MouseMove_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        OnUi(Sub()
-                 For I = 1 To 5
-                     Tick.Invoke(Main, {Main.tim_MouseMove, EventArgs.Empty})
-                 Next
-             End Sub)
+        Dim Ticks = Sub()
+                        For I = 1 To 5
+                            Tick.Invoke(Main, {Main.tim_MouseMove, EventArgs.Empty})
+                        Next
+                    End Sub
+        ' Before LoadSettings (a first start's dialogs) the ticks do nothing.
+        AutoBackupTime = ""
+        OnUi(Ticks)
+        Assert.Equal(Today.AddDays(-1), mLastBackup)
+        AutoBackupTime = "00:00"
+        OnUi(Ticks)
         Assert.Equal(Today, mLastBackup)
         Assert.Single(New IO.DirectoryInfo(DatabaseBackupPath.Replace("\", "/")).GetFiles("*.bak").Where(Function(F) F.LastWriteTime >= Before))
     End Sub
