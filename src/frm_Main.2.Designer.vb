@@ -378,6 +378,7 @@ Partial Class frm_Main
         'txt_TerminSuche
         '
         Me.txt_TerminSuche.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.txt_TerminSuche.AutoSize = False
         Me.txt_TerminSuche.BackColor = System.Drawing.Color.White
         Me.txt_TerminSuche.Font = New System.Drawing.Font("Arial", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txt_TerminSuche.Name = "txt_TerminSuche"

@@ -507,7 +507,7 @@ Partial Public Class frm_Main
             Next
 
             'Ohne Platz
-            If i = 1 Then ohneplatz += mRaum.Raum_PersonenGesamtOhnePlatzSum(pick_Temin.Value, mZeitfenster)
+            If i = 0 Then ohneplatz += mRaum.Raum_PersonenGesamtOhnePlatzSum(pick_Temin.Value, mZeitfenster)
 
             mRaum = Nothing
 

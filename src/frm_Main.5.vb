@@ -95,12 +95,16 @@ ErrorHandler:
             cal_Month.SelectDate(CurrentDate)
             pick_Temin.Value = CurrentDate
 
-            If ColName = "Raum" Or ColName = "Tisch" Then SelectTab(CLng(Raum_IDS), "")
+            ' The room's tab reloads the grid, so it is chosen after the click (Mono's grid reads
+            ' the clicked row once this handler returns).
+            If ColName = "Raum" Or ColName = "Tisch" Then BeginInvoke(Sub()
+                                                                         SelectTab(CLng(Raum_IDS), "")
 
-            If ColName = "Tisch" Then
-                ResetTischColour()
-                SetTischColour(Tische)
-            End If
+                                                                         If ColName = "Tisch" Then
+                                                                             ResetTischColour()
+                                                                             SetTischColour(Tische)
+                                                                         End If
+                                                                     End Sub)
 
             If ColName = "img" Then
                 If TerminFormIsOpen() = True Then TerminFormClose()
@@ -276,7 +280,7 @@ ErrorHandler:
             iX += EmpGrid.Rows(CurrentRow).Cells(0).Size.Height
             CurrentRow = CurrentRow + 1
 
-            If iX > PrintDocument1.DefaultPageSettings.PrintableArea.Height - PrintDocument1.DefaultPageSettings.Margins.Top - PrintDocument1.DefaultPageSettings.Margins.Bottom - 200.0F Then
+            If iX > PrintDocument1.DefaultPageSettings.Bounds.Height - PrintDocument1.DefaultPageSettings.Margins.Top - PrintDocument1.DefaultPageSettings.Margins.Bottom - 200.0F Then
                 e.HasMorePages = True
                 SiteCounter = SiteCounter + 1
                 Exit Sub
@@ -549,8 +553,8 @@ ErrorHandler:
         If tab_Räume.SelectedTab Is Nothing Then Exit Sub
         Dim mNummer As String = Trim(InputBox("Nummer des neuen Tisches", "Neuer Tisch"))
         If mNummer = "" Then Exit Sub
-        ' The first place on a 120 pixel grid that no table of the room covers yet.
-        Dim mPlatz As New Rectangle(20, 20, 80, 80)
+        ' The first place on a 140 pixel grid that no table of the room covers yet.
+        Dim mPlatz As New Rectangle(20, 20, 120, 120)
         Dim mFrei As Boolean = False
         Do Until mFrei
             mFrei = True
@@ -558,10 +562,10 @@ ErrorHandler:
                 If ctrl.Bounds.IntersectsWith(mPlatz) Then mFrei = False
             Next
             If mFrei = False Then
-                mPlatz.X += 120
+                mPlatz.X += 140
                 If mPlatz.Right > tab_Räume.SelectedTab.ClientSize.Width Then
                     mPlatz.X = 20
-                    mPlatz.Y += 120
+                    mPlatz.Y += 140
                 End If
             End If
         Loop

@@ -147,13 +147,47 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub FloorPlanShowsTheBookedSeatsAndTheGuestInTheTooltip()
+    Public Sub FloorPlanShowsTheBookedSeatsTheGuestAndTheGuestsWithoutPlace()
         Book(#12/5/2031 8:00:00 PM#, 5, "3", "Tooltip-Gast")
+        Book(#12/5/2031 8:00:00 PM#, 2, "", "Ohne-Platz-Gast")
         OnUi(Sub()
+                 Main.pick_Temin.Value = #12/5/2031 8:00:00 PM#
                  Main.TischeUpdate(#12/5/2031 8:00:00 PM#, True)
                  Dim Table = Main.tab_Räume.TabPages(0).Controls("Tisch3")
                  Assert.Contains("20:00 Tooltip-Gast", Main.ToolTip.GetToolTip(Table))
                  Assert.Contains(Table.Controls.Cast(Of Control), Function(C) C.Text = "5 / 6")
+                 ' The info text under the seat bar has room for a line.
+                 Assert.True(Table.Controls("InfoButton" & Table.Tag).Height >= 20)
+                 Assert.Contains("2 ohne Platz", Main.lbl_ReservierungenGesamtPersonen.Text)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ClickOnTheRoomOfABookingInAnotherRoomShowsThatRoom()
+        Dim Table As String = ""
+        OnUi(Sub()
+                 Answer("Terrasse")
+                 Main.mnu_NeuerRaum.PerformClick()
+                 Main.tab_Räume.SelectedTab = Main.tab_Räume.TabPages.Cast(Of TabPage).Single(Function(T) T.Text = "Terrasse")
+                 Answer("T1")
+                 Main.mnu_NeuerTisch.PerformClick()
+                 Table = Main.tab_Räume.SelectedTab.Controls.Cast(Of Control).Single(Function(C) C.Name.StartsWith("Tisch")).Tag
+                 Main.tab_Räume.SelectedIndex = 0
+             End Sub)
+        Book(#1/3/2035 7:00:00 PM#, 2, "1", "Drinnen")
+        Book(#1/4/2035 7:00:00 PM#, 2, Table, "Draussen")
+        OnUi(Sub()
+                 Dim Grid = Main.grid_Termine
+                 Main.LoadTerminTabelle("", 0, 0, #1/1/2035#, 0, True, 0, False, False, True)
+                 Assert.Equal("Draussen", Grid.Rows(1).Cells("Name").Value)
+                 Dim Cell = Grid.GetCellDisplayRectangle(Grid.Columns("Raum").Index, 1, False)
+                 Dim Click = GetType(DataGridView).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                 Click.Invoke(Grid, {New MouseEventArgs(MouseButtons.Left, 1, Cell.X + 3, Cell.Y + 3, 0)})
+             End Sub)
+        OnUi(Sub()
+                 Assert.Equal("Terrasse", Main.tab_Räume.SelectedTab.Text)
+                 Answer("Yes")
+                 Main.mnu_LöschenRaum.PerformClick()
              End Sub)
     End Sub
 End Class

@@ -13,8 +13,8 @@ IF OBJECT_ID('dbo.StammdatenTische') IS NULL CREATE TABLE dbo.StammdatenTische (
     Tisch_MaxPersonen int NOT NULL DEFAULT 4,
     Tisch_Pos_Top int NOT NULL DEFAULT 10,
     Tisch_Pos_Left int NOT NULL DEFAULT 10,
-    Tisch_Pos_Height int NOT NULL DEFAULT 80,
-    Tisch_Pos_Width int NOT NULL DEFAULT 80)
+    Tisch_Pos_Height int NOT NULL DEFAULT 120,
+    Tisch_Pos_Width int NOT NULL DEFAULT 120)
 GO
 IF OBJECT_ID('dbo.Termine') IS NULL CREATE TABLE dbo.Termine (
     Termin_ID int IDENTITY(1,1) PRIMARY KEY,
@@ -172,9 +172,9 @@ GO
 IF NOT EXISTS (SELECT * FROM dbo.StammdatenRaum) INSERT INTO dbo.StammdatenRaum (Raum_Bezeichnung, Raum_Sortierung, Raum_Icon_im_Kalender) VALUES ('Gastraum', 1, 1)
 GO
 IF NOT EXISTS (SELECT * FROM dbo.StammdatenTische) INSERT INTO dbo.StammdatenTische (Tisch_Raum_ID, Tisch_Nummer, Tisch_MaxPersonen, Tisch_Pos_Top, Tisch_Pos_Left, Tisch_Pos_Height, Tisch_Pos_Width)
-    SELECT Raum_ID, '1', 4, 20, 20, 80, 80 FROM dbo.StammdatenRaum WHERE Raum_Sortierung = 1
-    UNION ALL SELECT Raum_ID, '2', 4, 20, 140, 80, 80 FROM dbo.StammdatenRaum WHERE Raum_Sortierung = 1
-    UNION ALL SELECT Raum_ID, '3', 6, 140, 20, 80, 120 FROM dbo.StammdatenRaum WHERE Raum_Sortierung = 1
+    SELECT Raum_ID, '1', 4, 20, 20, 120, 120 FROM dbo.StammdatenRaum WHERE Raum_Sortierung = 1
+    UNION ALL SELECT Raum_ID, '2', 4, 20, 160, 120, 120 FROM dbo.StammdatenRaum WHERE Raum_Sortierung = 1
+    UNION ALL SELECT Raum_ID, '3', 6, 160, 20, 120, 120 FROM dbo.StammdatenRaum WHERE Raum_Sortierung = 1
 GO
 IF NOT EXISTS (SELECT * FROM dbo.Anlass) INSERT INTO dbo.Anlass (Anlass_text, Anlass_Order) VALUES ('Reservierung', 1)
 GO
