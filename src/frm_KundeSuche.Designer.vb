@@ -80,7 +80,8 @@ Partial Class frm_KundeSuche
         '
         'ts_SucheText
         '
-        Me.ts_SucheText.AutoSize = False
+        ' Mono sizes a toolstrip text box by its text; the minimum keeps the designer width.
+        Me.ts_SucheText.TextBox.MinimumSize = New System.Drawing.Size(100, 0)
         Me.ts_SucheText.Font = New System.Drawing.Font("Arial Narrow", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ts_SucheText.Name = "ts_SucheText"
         Me.ts_SucheText.Size = New System.Drawing.Size(100, 25)

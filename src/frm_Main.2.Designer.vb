@@ -378,7 +378,8 @@ Partial Class frm_Main
         'txt_TerminSuche
         '
         Me.txt_TerminSuche.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.txt_TerminSuche.AutoSize = False
+        ' Mono sizes a toolstrip text box by its text; the minimum keeps the designer width.
+        Me.txt_TerminSuche.TextBox.MinimumSize = New System.Drawing.Size(116, 0)
         Me.txt_TerminSuche.BackColor = System.Drawing.Color.White
         Me.txt_TerminSuche.Font = New System.Drawing.Font("Arial", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txt_TerminSuche.Name = "txt_TerminSuche"

@@ -29,6 +29,10 @@ Public Class DesignAndMaintenanceTests
                  Answer("W1", "Yes")
                  Click(Main.mnu_LöschenTisch)
                  Assert.Empty(Main.tab_Räume.SelectedTab.Controls.Cast(Of Control).Where(Function(C) C.Name.StartsWith("Tisch")))
+                 ' A number that the room does not have is reported (the delete counts its rows).
+                 Dim Missing = Answer("W9", "Yes", "OK")
+                 Click(Main.mnu_LöschenTisch)
+                 Assert.Empty(Missing)
                  Answer("Yes")
                  Click(Main.mnu_LöschenRaum)
                  Assert.DoesNotContain("Wintergarten", Main.tab_Räume.TabPages.Cast(Of TabPage).Select(Function(T) T.Text))

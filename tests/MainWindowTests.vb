@@ -13,6 +13,8 @@ Public Class MainWindowTests
                  Assert.False(StartInit)
                  Assert.Equal("Gastraum", Main.tab_Räume.TabPages(0).Text)
                  Assert.Equal(3, Main.tab_Räume.TabPages(0).Controls.Cast(Of Control).Count(Function(c) c.Name.StartsWith("Tisch")))
+                 ' The Schnellsuche box keeps its designer width, so the search text can be read.
+                 Assert.Equal(116, Main.txt_TerminSuche.Width)
              End Sub)
     End Sub
 

@@ -29,9 +29,10 @@ Public Module TestProgram
 
     ''' <summary>
     ''' Answers the next modal dialogs on the UI thread, one answer each: the text for an input
-    ''' box (confirmed with its OK button), or the caption of the button to press.
+    ''' box (confirmed with its OK button), or the caption of the button to press. Returns the
+    ''' answers still waiting for their dialog.
     ''' </summary>
-    Public Sub Answer(ParamArray Answers As String())
+    Public Function Answer(ParamArray Answers As String()) As Queue(Of String)
         Dim Pending As New Queue(Of String)(Answers)
         Dim Poll As New Timer With {.Interval = 200}
         AddHandler Poll.Tick, Sub()
@@ -48,7 +49,8 @@ Public Module TestProgram
                                   If Pending.Count = 0 Then Poll.Stop()
                               End Sub
         Poll.Start()
-    End Sub
+        Return Pending
+    End Function
 
     Private Function AllControls(Parent As Control) As List(Of Control)
         Dim Found As New List(Of Control)

@@ -23,6 +23,8 @@ Public Class WebTests
         Dim All = Page("index.htm?date=&Anzeigen=Alle")
         Assert.Contains("Vogel", All)
         Assert.Contains("Wolf", All)
+        ' Ticking Alle sends it with an empty date, and the box comes back ticked.
+        Assert.Contains("value=""Alle"" checked onclick=""if (this.checked) this.form.date.value = '';", All)
         Dim Search = Page("index.htm?Suche=Wolf")
         Assert.Contains("Wolf", Search)
         Assert.DoesNotContain("Vogel", Search)

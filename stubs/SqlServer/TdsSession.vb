@@ -257,7 +257,7 @@ Public Class TdsSession
             Using Reader = Command.ExecuteReader()
                 If Reader.FieldCount = 0 Then
                     Dim Count = Math.Max(Reader.RecordsAffected, 0)
-                    WriteDoneToken(DoneToken, 1, If(First = "SELECT" OrElse First = "INSERT" OrElse First = "UPDATE" OrElse First = "DELETE", &H10, 0), Count)
+                    WriteDoneToken(DoneToken, 1, If(First = "SELECT" OrElse First = "INSERT" OrElse First = "UPDATE" OrElse First = "DELETE", &H10, 0), Count, First)
                     Return Count
                 End If
                 Dim Rows = WriteResult(Reader, Plain)
@@ -378,9 +378,16 @@ Public Class TdsSession
         WriteDoneToken(&HFD, 0, Status, Count)
     End Sub
 
-    ''' <summary>DONE or DONEINPROC; More sets DONE_MORE, since the final DONE of the message follows.</summary>
-    Private Sub WriteDoneToken(Token As Byte, More As Integer, Optional Status As Integer = 0, Optional Count As Long = 0)
-        Output.Write(Token) : Output.Write(CUShort(Status Or More)) : Output.Write(CUShort(&HC1)) : Output.Write(Count)
+    ''' <summary>DONE or DONEINPROC; More sets DONE_MORE, since the final DONE of the message follows.
+    ''' CurCmd names the statement as SQL Server does; the client counts rows for any but SELECT.</summary>
+    Private Sub WriteDoneToken(Token As Byte, More As Integer, Optional Status As Integer = 0, Optional Count As Long = 0, Optional Statement As String = "SELECT")
+        Dim CurCmd As Integer = &HC1
+        Select Case Statement
+            Case "INSERT" : CurCmd = &HC3
+            Case "DELETE" : CurCmd = &HC4
+            Case "UPDATE" : CurCmd = &HC5
+        End Select
+        Output.Write(Token) : Output.Write(CUShort(Status Or More)) : Output.Write(CUShort(CurCmd)) : Output.Write(Count)
     End Sub
 
     Private Sub WriteError(Message As String)
