@@ -93,7 +93,8 @@ Public Class frm_KundeSuche
     Private Sub cmd_Übernehmen_Click(sender As Object, e As EventArgs) Handles cmd_Übernehmen.Click
         Kunde_ID = grid_Kunde.CurrentRow.Cells(0).Value
         ' The window is hidden, not closed, so the opener can still read Kunde_ID afterwards.
-        Hide()
+        ' A dialog result ends ShowDialog under Mono too, where Hide leaves the opener disabled.
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Sub grid_Kunde_CellMouseDoubleClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles grid_Kunde.CellMouseDoubleClick
@@ -101,7 +102,7 @@ Public Class frm_KundeSuche
 
         If SelectForTermin = True Then
             Kunde_ID = grid_Kunde.CurrentRow.Cells(0).Value
-            Hide()
+            DialogResult = DialogResult.OK
 
         Else
             Dim myFrm As frm_Kunden
@@ -162,14 +163,14 @@ Public Class frm_KundeSuche
         If e.KeyCode = Keys.Enter Then
             'Übernehmen
             Kunde_ID = grid_Kunde.CurrentRow.Cells(0).Value
-            Hide()
+            DialogResult = DialogResult.OK
         End If
     End Sub
 
     Private Sub frm_KundeSuche_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' The stored close reason lets the opener tell a real close apart from a Hide after a
-        ' selection.
-        FensterZu = e.CloseReason
+        ' The stored close reason lets the opener tell a real close apart from a selection.
+        ' Mono reports a selection's dialog result as UserClosing, Windows as None.
+        FensterZu = If(DialogResult = DialogResult.OK, CloseReason.None, e.CloseReason)
 
     End Sub
 

@@ -81,6 +81,34 @@ Public Class BookingAndGuestTests
     End Sub
 
     <Fact>
+    Public Sub GuestTakenOverFromTheSearchListOpensForEditing()
+        Dim Guest As New Kunde(True)
+        Guest.Nachname = "Übernahme"
+        Guest.Save()
+        Dim Opened As String = ""
+        Dim Poll As New Timer With {.Interval = 200}
+        AddHandler Poll.Tick, Sub()
+                                  Dim List = Application.OpenForms.OfType(Of frm_KundeSuche).FirstOrDefault(Function(F) F.Visible)
+                                  Dim Edit = Application.OpenForms.OfType(Of frm_Kunden).FirstOrDefault(Function(F) F.Visible)
+                                  If List IsNot Nothing Then
+                                      List.KundenTabelle("Übernahme")
+                                      List.cmd_Übernehmen.PerformClick()
+                                  ElseIf Edit IsNot Nothing Then
+                                      Poll.Stop()
+                                      Opened = Edit.txt_Nachname.Text
+                                      Edit.Close()
+                                  End If
+                              End Sub
+        OnUi(Sub()
+                 Poll.Start()
+                 Main.cmd_Adresse_Suchen.PerformClick()
+                 Poll.Stop()
+             End Sub)
+        SendSQL("Delete from Kunden where Kunde_ID=" & Guest.Kunden_ID)
+        Assert.Equal("Übernahme", Opened)
+    End Sub
+
+    <Fact>
     Public Sub BookingListIsExportedAsCsv()
         Book(#10/4/2031 7:00:00 PM#, 3, "2", "Export")
         Dim Before = Now.AddSeconds(-1)
