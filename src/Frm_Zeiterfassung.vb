@@ -46,9 +46,14 @@ Public Class frm_Zeiterfassung
 
         grid_Zeiterfassung.Columns("Zeiterfassung_ID").Visible = False
         grid_Zeiterfassung.Columns("Zeiterfassung_Mitarbeiter_ID").Visible = False
+        ' Windows puts the current cell on the first shown column, Von; Mono leaves it on the
+        ' hidden ID, where a stamp would land.
+        If grid_Zeiterfassung.Rows.Count > 0 Then grid_Zeiterfassung.CurrentCell = grid_Zeiterfassung.Rows(0).Cells("Von")
 
 
         grid_Zeiterfassung.DefaultCellStyle.Font = New Font("Arial", 12)
+        ' Mono sizes the columns to their headers only; this fits them to the times.
+        grid_Zeiterfassung.AutoResizeColumns()
 
         'Gesamtzeit diesen Monat
         Dim rst_ZeitSumme As Recordset = New Recordset

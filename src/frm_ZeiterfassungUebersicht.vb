@@ -54,6 +54,8 @@ Public Class frm_ZeiterfassungUebersicht
         grid_Zeiterfassung.Columns("Zeiterfassung_ID").Visible = False
         grid_Zeiterfassung.Columns("Zeiterfassung_Mitarbeiter_ID").Visible = False
         grid_Zeiterfassung.DefaultCellStyle.Font = New Drawing.Font("Arial", 12)
+        ' Mono sizes the columns to their headers only; this fits them to the times.
+        grid_Zeiterfassung.AutoResizeColumns()
 
         Dim rs As New ADODB.Recordset
         ' Reuses the grid's filter so the total matches the listed rows.

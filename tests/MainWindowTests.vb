@@ -109,7 +109,7 @@ Public Class MainWindowTests
                  Form.Show()
                  Form.cmd_Neu.PerformClick()
                  Dim Grid = Form.grid_Zeiterfassung
-                 Grid.CurrentCell = Grid.Rows(0).Cells("Von")
+                 ' Stamped right after Neu, without a click on a cell: it lands in Von.
                  Form.DateTimePicker1.Value = Today.AddHours(8)
                  Form.cmd_Stempeln.PerformClick()
                  Form.DateTimePicker1.Value = Today.AddHours(16.5)
@@ -119,6 +119,8 @@ Public Class MainWindowTests
                  Assert.Equal(Today.AddHours(16.5), CDate(Grid.Rows(0).Cells("Bis").Value))
                  Assert.Equal(510, CInt(Grid.Rows(0).Cells("Minuten").Value))
                  Assert.StartsWith("08:30", Form.lbl_ZeitDiesenMonat.Text)
+                 ' The times fit their columns, so they can be read.
+                 Assert.True(Grid.Columns("Von").Width >= TextRenderer.MeasureText(CStr(Grid.Rows(0).Cells("Von").FormattedValue), Grid.DefaultCellStyle.Font).Width)
                  Form.Close()
              End Sub)
     End Sub
@@ -144,6 +146,7 @@ Public Class MainWindowTests
                  Form.com_Jahr.SelectedItem = ""
                  Assert.Equal(3, Form.grid_Zeiterfassung.Rows.Count)
                  Assert.StartsWith("04:30", Form.lbl_ZeitDiesenMonat.Text)
+                 Assert.True(Form.grid_Zeiterfassung.Columns("Bis").Width >= TextRenderer.MeasureText(CStr(Form.grid_Zeiterfassung.Rows(0).Cells("Bis").FormattedValue), Form.grid_Zeiterfassung.DefaultCellStyle.Font).Width)
                  Form.Close()
              End Sub)
     End Sub
