@@ -149,6 +149,7 @@ Public Class frm_Zeiterfassung
             grid_Zeiterfassung.Rows(grid_Zeiterfassung.CurrentCell.RowIndex).Cells("Minuten").Value =
                 DateDiff(DateInterval.Minute, CDate(grid_Zeiterfassung.Rows(grid_Zeiterfassung.CurrentCell.RowIndex).Cells("Von").Value), CDate(grid_Zeiterfassung.Rows(grid_Zeiterfassung.CurrentCell.RowIndex).Cells("bis").Value))
         End If
+        grid_Zeiterfassung.AutoResizeColumns()
 
     End Sub
 

@@ -112,6 +112,8 @@ Public Class MainWindowTests
                  ' Stamped right after Neu, without a click on a cell: it lands in Von.
                  Form.DateTimePicker1.Value = Today.AddHours(8)
                  Form.cmd_Stempeln.PerformClick()
+                 ' The times fit their columns, so they can be read.
+                 Assert.True(Grid.Columns("Von").Width >= TextRenderer.MeasureText(CStr(Grid.Rows(0).Cells("Von").FormattedValue), Grid.DefaultCellStyle.Font).Width)
                  Form.DateTimePicker1.Value = Today.AddHours(16.5)
                  Form.cmd_Stempeln.PerformClick()
                  Form.cmd_Aktualisieren.PerformClick()
@@ -119,8 +121,7 @@ Public Class MainWindowTests
                  Assert.Equal(Today.AddHours(16.5), CDate(Grid.Rows(0).Cells("Bis").Value))
                  Assert.Equal(510, CInt(Grid.Rows(0).Cells("Minuten").Value))
                  Assert.StartsWith("08:30", Form.lbl_ZeitDiesenMonat.Text)
-                 ' The times fit their columns, so they can be read.
-                 Assert.True(Grid.Columns("Von").Width >= TextRenderer.MeasureText(CStr(Grid.Rows(0).Cells("Von").FormattedValue), Grid.DefaultCellStyle.Font).Width)
+                 Assert.True(Grid.Columns("Bis").Width >= TextRenderer.MeasureText(CStr(Grid.Rows(0).Cells("Bis").FormattedValue), Grid.DefaultCellStyle.Font).Width)
                  Form.Close()
              End Sub)
     End Sub
