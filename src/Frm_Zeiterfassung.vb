@@ -36,6 +36,9 @@ Public Class frm_Zeiterfassung
 
         da.Fill(ds, SQL)
 
+        grid_Zeiterfassung.DefaultCellStyle.Font = New Font("Arial", 12)
+        ' The rows are made as high as the font's line: Mono draws no text that does not fit.
+        grid_Zeiterfassung.RowTemplate.Height = grid_Zeiterfassung.DefaultCellStyle.Font.Height + 9
         ' The table is filled and looked up under the SQL text as its name, so both calls must use
         ' the same string.
         grid_Zeiterfassung.DataSource = ds.Tables(SQL)
@@ -51,7 +54,6 @@ Public Class frm_Zeiterfassung
         If grid_Zeiterfassung.Rows.Count > 0 Then grid_Zeiterfassung.CurrentCell = grid_Zeiterfassung.Rows(0).Cells("Von")
 
 
-        grid_Zeiterfassung.DefaultCellStyle.Font = New Font("Arial", 12)
         ' Mono sizes the columns to their headers only; this fits them to the times.
         grid_Zeiterfassung.AutoResizeColumns()
 

@@ -44,7 +44,7 @@ Public Class frm_Computerbrowser
 
     Private Sub TreeView1_NodeMouseDoubleClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles TreeView1.NodeMouseDoubleClick
         Computername = e.Node.Tag
-        Me.Hide()
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListBox1.SelectedIndexChanged
@@ -53,15 +53,16 @@ Public Class frm_Computerbrowser
 
     Private Sub ListBox1_DoubleClick(sender As Object, e As EventArgs) Handles ListBox1.DoubleClick
         If ListBox1.SelectedItem Is Nothing Then Exit Sub
-        ' The caller reads Computername after Hide; the form is only hidden, not closed.
+        ' The caller reads Computername after the dialog ends; a dialog result ends ShowDialog
+        ' under Mono too, where Hide leaves the other windows disabled.
         Computername = ListBox1.SelectedItem.ToString
-        Me.Hide()
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Sub Cmd_OK_Click(sender As Object, e As EventArgs) Handles cmd_OK.Click
         If ListBox1.SelectedItem Is Nothing Then Exit Sub
         Computername = ListBox1.SelectedItem.ToString
-        Me.Hide()
+        DialogResult = DialogResult.OK
     End Sub
 
 End Class

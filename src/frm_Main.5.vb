@@ -280,7 +280,7 @@ ErrorHandler:
             iX += EmpGrid.Rows(CurrentRow).Cells(0).Size.Height
             CurrentRow = CurrentRow + 1
 
-            If iX > PrintDocument1.DefaultPageSettings.Bounds.Height - PrintDocument1.DefaultPageSettings.Margins.Top - PrintDocument1.DefaultPageSettings.Margins.Bottom - 200.0F Then
+            If iX > e.MarginBounds.Height - 200.0F Then
                 e.HasMorePages = True
                 SiteCounter = SiteCounter + 1
                 Exit Sub
@@ -374,6 +374,7 @@ ErrorHandler:
             If F2.FensterZu <> 3 Then
                 Dim F3 = New frm_Kunden
                 F3.Kunde_ID = F2.Kunde_ID
+                F3.AlsMitarbeiter = 1
                 F3.ShowDialog()
                 F3 = Nothing
             End If
@@ -595,9 +596,12 @@ ErrorHandler:
             mCmd.Parameters.AddWithValue("@Raum", CLng(tab_Räume.SelectedTab.Tag))
             mCmd.Parameters.AddWithValue("@Nummer", mNummer)
             mCon.Open()
-            If mCmd.ExecuteNonQuery() = 0 Then MsgBox("Tisch " & mNummer & " nicht gefunden", vbInformation)
+            If mCmd.ExecuteNonQuery() = 0 Then
+                MsgBox("Tisch " & mNummer & " nicht gefunden", vbInformation)
+            Else
+                SetLog("Deleted table " & mNummer)
+            End If
         End Using
-        SetLog("Deleted table " & mNummer)
         ReloadRäumeUndTische()
     End Sub
 

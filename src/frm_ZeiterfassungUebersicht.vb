@@ -45,6 +45,9 @@ Public Class frm_ZeiterfassungUebersicht
         ' The table is keyed by the SQL text, so Fill and the Tables lookup must use the same
         ' string.
         DA.Fill(DB, sqlSelect)
+        grid_Zeiterfassung.DefaultCellStyle.Font = New Drawing.Font("Arial", 12)
+        ' The rows are made as high as the font's line: Mono draws no text that does not fit.
+        grid_Zeiterfassung.RowTemplate.Height = grid_Zeiterfassung.DefaultCellStyle.Font.Height + 9
         grid_Zeiterfassung.DataSource = DB.Tables(sqlSelect)
 
         DA = Nothing
@@ -53,7 +56,6 @@ Public Class frm_ZeiterfassungUebersicht
 
         grid_Zeiterfassung.Columns("Zeiterfassung_ID").Visible = False
         grid_Zeiterfassung.Columns("Zeiterfassung_Mitarbeiter_ID").Visible = False
-        grid_Zeiterfassung.DefaultCellStyle.Font = New Drawing.Font("Arial", 12)
         ' Mono sizes the columns to their headers only; this fits them to the times.
         grid_Zeiterfassung.AutoResizeColumns()
 

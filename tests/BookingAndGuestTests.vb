@@ -109,6 +109,44 @@ Public Class BookingAndGuestTests
     End Sub
 
     <Fact>
+    Public Sub EmployeeTakenOverFromTheSearchListIsSavedAsEmployee()
+        Dim Employee As New Kunde(True)
+        Employee.Nachname = "Ober"
+        Employee.AlsMitarbeiter = 1
+        Employee.KundeIstAdministrator = 1
+        Employee.Kennwort = "ober1"
+        Employee.Save()
+        Dim Poll As New Timer With {.Interval = 200}
+        AddHandler Poll.Tick, Sub()
+                                  Dim Password = Application.OpenForms.OfType(Of frm_Kennwort).FirstOrDefault(Function(F) F.Visible)
+                                  Dim List = Application.OpenForms.OfType(Of frm_KundeSuche).FirstOrDefault(Function(F) F.Visible)
+                                  Dim Edit = Application.OpenForms.OfType(Of frm_Kunden).FirstOrDefault(Function(F) F.Visible)
+                                  If Password IsNot Nothing Then
+                                      Password.txt_Kennwort.Text = "admin"
+                                      Password.cmd_OK.PerformClick()
+                                  ElseIf List IsNot Nothing Then
+                                      List.KundenTabelle("Ober")
+                                      List.cmd_Übernehmen.PerformClick()
+                                  ElseIf Edit IsNot Nothing Then
+                                      Poll.Stop()
+                                      Edit.cmd_OK.PerformClick()
+                                      Edit.Close()
+                                  End If
+                              End Sub
+        OnUi(Sub()
+                 Poll.Start()
+                 Main.MitarbeiterSuchenToolStripMenuItem.PerformClick()
+                 Poll.Stop()
+             End Sub)
+        Dim Saved As New Kunde
+        Saved.LoadKundeWithID(Employee.Kunden_ID)
+        SendSQL("Delete from Kunden where Kunde_ID=" & Employee.Kunden_ID)
+        Assert.Equal(1, Saved.AlsMitarbeiter)
+        Assert.Equal(1, Saved.KundeIstAdministrator)
+        Assert.Equal("ober1", Saved.Kennwort)
+    End Sub
+
+    <Fact>
     Public Sub BookingListIsExportedAsCsv()
         Book(#10/4/2031 7:00:00 PM#, 3, "2", "Export")
         Dim Before = Now.AddSeconds(-1)

@@ -11,6 +11,9 @@ Public Class MainWindowTests
     Public Sub StartDrawsTheRoomsAndTables()
         OnUi(Sub()
                  Assert.False(StartInit)
+                 ' The server chosen at the first start is kept, and the main window takes clicks.
+                 Assert.Equal("127.0.0.1\SQLEXPRESS", GetINISetting("Reservierungsplan", "DataSource"))
+                 Assert.True(Main.Enabled)
                  Assert.Equal("Gastraum", Main.tab_Räume.TabPages(0).Text)
                  Assert.Equal(3, Main.tab_Räume.TabPages(0).Controls.Cast(Of Control).Count(Function(c) c.Name.StartsWith("Tisch")))
                  ' The Schnellsuche box keeps its designer width, so the search text can be read.
@@ -122,6 +125,8 @@ Public Class MainWindowTests
                  Assert.Equal(510, CInt(Grid.Rows(0).Cells("Minuten").Value))
                  Assert.StartsWith("08:30", Form.lbl_ZeitDiesenMonat.Text)
                  Assert.True(Grid.Columns("Bis").Width >= TextRenderer.MeasureText(CStr(Grid.Rows(0).Cells("Bis").FormattedValue), Grid.DefaultCellStyle.Font).Width)
+                 ' A row holds a whole line of its font inside the cell's border and text margins.
+                 Assert.True(Grid.Rows(0).Height - 4 >= Grid.DefaultCellStyle.Font.Height)
                  Form.Close()
              End Sub)
     End Sub
@@ -148,6 +153,7 @@ Public Class MainWindowTests
                  Assert.Equal(3, Form.grid_Zeiterfassung.Rows.Count)
                  Assert.StartsWith("04:30", Form.lbl_ZeitDiesenMonat.Text)
                  Assert.True(Form.grid_Zeiterfassung.Columns("Bis").Width >= TextRenderer.MeasureText(CStr(Form.grid_Zeiterfassung.Rows(0).Cells("Bis").FormattedValue), Form.grid_Zeiterfassung.DefaultCellStyle.Font).Width)
+                 Assert.True(Form.grid_Zeiterfassung.Rows(0).Height - 4 >= Form.grid_Zeiterfassung.DefaultCellStyle.Font.Height)
                  Form.Close()
              End Sub)
     End Sub

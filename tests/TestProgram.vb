@@ -10,7 +10,8 @@ Public Module TestProgram
         TestDatabase.Use()
         SendSQL("insert into Terminal (Terminal_GUID,Terminal_Name) values ('test','Test')")
         Dim Ini = IO.Path.Combine(GetAppPath(), "Reservierungsplan.ini")
-        IO.File.WriteAllLines(Ini, {"[Reservierungsplan]", "DataSource=" & DataSource, "DatabaseName=" & DatabaseName,
+        ' No DataSource: the program asks for the server as at its first start.
+        IO.File.WriteAllLines(Ini, {"[Reservierungsplan]", "DatabaseName=" & DatabaseName,
             "DatabasePassword=test", "TerminalID=1", "StartCallMonitor=False", "CheckUpdate=False", "FensterMax=False",
             "URLUpdatePath=http://127.0.0.1:8000/Version.txt"})
         Dim Ready As New Threading.ManualResetEvent(False)
@@ -18,6 +19,7 @@ Public Module TestProgram
                                            Dim Form = Global.Reservierungsplan.My.MyProject.Forms.frm_Main
                                            AddHandler Form.Shown, Sub() Ready.Set()
                                            Main = Form
+                                           ChooseServer()
                                            Application.Run(Form)
                                        End Sub)
         Ui.SetApartmentState(Threading.ApartmentState.STA)
@@ -26,6 +28,19 @@ Public Module TestProgram
         Ready.WaitOne(120000)
         Return Main
     End Function
+
+    ''' <summary>Picks the test's server in the first start's server choice once the scan lists it.</summary>
+    Private Sub ChooseServer()
+        Dim Poll As New Timer With {.Interval = 200}
+        AddHandler Poll.Tick, Sub()
+                                  Dim Browser = Application.OpenForms.OfType(Of frm_Computerbrowser).FirstOrDefault()
+                                  If Browser Is Nothing OrElse Browser.ListBox1.Items.Count = 0 Then Return
+                                  Poll.Stop()
+                                  Browser.ListBox1.SelectedItem = DataSource
+                                  Browser.cmd_OK.PerformClick()
+                              End Sub
+        Poll.Start()
+    End Sub
 
     ''' <summary>
     ''' Answers the next modal dialogs on the UI thread, one answer each: the text for an input
