@@ -28,6 +28,7 @@ Public Class ComboIcon
         Dim tBound As New Rectangle
         tBound = e.Bounds
         'inizio disegno
+        Dim Brush As New SolidBrush(e.ForeColor)
         Try
             ' Throws for entries that are not ComboBoxIconItem, or at index -1; the Catch then
             ' draws ToString or the control's Text.
@@ -35,20 +36,21 @@ Public Class ComboIcon
             If it.ImageIndex <> -1 Then
                 ImageList.Draw(e.Graphics, tBound.Left, tBound.Top, it.ImageIndex)
                 ' Shift the text one image width right to clear the icon.
-                e.Graphics.DrawString(it.Text, e.Font, New SolidBrush(e.ForeColor), tBound.Left + tSize.Width, tBound.Top)
+                e.Graphics.DrawString(it.Text, e.Font, Brush, tBound.Left + tSize.Width, tBound.Top)
             Else
-                e.Graphics.DrawString(it.Text, e.Font, New SolidBrush(e.ForeColor), tBound.Left, tBound.Top)
+                e.Graphics.DrawString(it.Text, e.Font, Brush, tBound.Left, tBound.Top)
             End If
         Catch ex As Exception
 
             If e.Index <> -1 Then
-                e.Graphics.DrawString(Me.Items(e.Index).ToString, e.Font, New SolidBrush(e.ForeColor), tBound.Left, tBound.Top)
+                e.Graphics.DrawString(Me.Items(e.Index).ToString, e.Font, Brush, tBound.Left, tBound.Top)
             Else
 
-                e.Graphics.DrawString(Me.Text, e.Font, New SolidBrush(e.ForeColor), tBound.Left, tBound.Top)
+                e.Graphics.DrawString(Me.Text, e.Font, Brush, tBound.Left, tBound.Top)
             End If
 
         End Try
+        Brush.Dispose()
 
         MyBase.OnDrawItem(e)
     End Sub

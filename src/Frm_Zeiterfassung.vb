@@ -35,6 +35,7 @@ Public Class frm_Zeiterfassung
         da.SelectCommand = New OleDb.OleDbCommand(SQL, conn)
 
         da.Fill(ds, SQL)
+        conn.Close()
 
         grid_Zeiterfassung.DefaultCellStyle.Font = New Font("Arial", 12)
         ' The rows are made as high as the font's line: Mono draws no text that does not fit.
@@ -123,6 +124,8 @@ Public Class frm_Zeiterfassung
     Private Sub ZeitEintragen()
         Dim SQL As String
         If grid_Zeiterfassung.SelectedCells.Count <> 1 Then Exit Sub
+        ' Only Von and Bis take a time.
+        If grid_Zeiterfassung.Columns(grid_Zeiterfassung.CurrentCell.ColumnIndex).Name <> "Von" And grid_Zeiterfassung.Columns(grid_Zeiterfassung.CurrentCell.ColumnIndex).Name <> "Bis" Then Exit Sub
 
         ' The cell is written first because the UPDATE below reads its value back from the grid.
         grid_Zeiterfassung.SelectedCells(0).Value = DateTimePicker1.Value

@@ -25,7 +25,8 @@ Public Class Kunde
         Dim me_Guid As String
         Dim mSQL As String
         mRS = New ADODB.Recordset
-        me_Guid = System.Guid.NewGuid.ToString
+        ' The terminal's ID leads the GUID, so a start clears only this terminal's unsaved rows.
+        me_Guid = Terminal_ID & ":" & System.Guid.NewGuid.ToString
         mSQL = "insert into Kunden (Kunde_GUID,Kunde_Angelegt_Am) VALUES ('" & me_Guid & "','" & Now() & "')"
         mod_Main.SendSQL(mSQL)
         mSQL = "Select Kunde_ID from Kunden where Kunde_GUID='" & me_Guid & "'"
@@ -247,7 +248,7 @@ Public Class Kunde
     End Function
 
     Public Function LoadKundeWithCallNumber(ByVal mCallNumber As String)
-        If Not IsNumeric(mCallNumber) Then
+        If Not IsNumeric(Replace(Replace(mCallNumber, " ", ""), "+", "")) Then
             Exit Function
         End If
         Dim mSQL As String

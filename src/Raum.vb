@@ -17,7 +17,7 @@ Public Class Raum
             sSQL = "Select Raum_ID,Raum_MaxPersonen,Raum_Bezeichnung,Raum_Icon_im_Kalender from RaumTischView where Raum_ID=" & Raum_ID
             mRS = ReceiveSQL(sSQL)
         End If
-        If mRS.EOF Then Exit Sub
+        If mRS.EOF Then mRS.Close() : Exit Sub
         mRaum_ID = mRS.Fields("Raum_ID").Value
         mRaum_MaxPersonen = mRS.Fields("Raum_MaxPersonen").Value
         mRaum_Bezeichnung = mRS.Fields("Raum_Bezeichnung").Value

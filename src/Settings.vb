@@ -32,6 +32,7 @@ Public Class Settings
         mSettings_Zeitraum_Mittag_bis = rs.Fields("Settings_Zeitraum_Mittag_bis").Value
         mSettings_Zeitraum_Abends_von = rs.Fields("Settings_Zeitraum_Abends_von").Value
         mSettings_Zeitraum_Abends_bis = rs.Fields("Settings_Zeitraum_Abends_bis").Value
+        rs.Close()
     End Sub
     Property Settings_Zeitraum_Mittag_von() As String
         Get

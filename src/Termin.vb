@@ -237,14 +237,14 @@ Public Class Termin
             ' the select below find exactly that row again.
             mTermin_GUID = Guid.NewGuid.ToString
 
-            If IsDate(StandardDatum) Then
+            If StandardDatum <> Nothing Then
                 ' Now and StandardDatum are concatenated as text in the current culture's date
                 ' format, so the database has to accept that format. Duration starts at
                 ' TerminStandardDauerMin.
-                Cmd = "insert into Termine (Termin_GUID,Termin_Angelegt_Am,Termin_VonDatumUhrzeit,Termin_Dauer) VALUES ('" & mTermin_GUID & "','" & Now & "','" & StandardDatum & "','" & TerminStandardDauerMin & "')"
+                Cmd = "insert into Termine (Termin_GUID,Termin_Angelegt_Am,Termin_VonDatumUhrzeit,Termin_Dauer,Termin_Angelegt_von_Terminal_ID) VALUES ('" & mTermin_GUID & "','" & Now & "','" & StandardDatum & "','" & TerminStandardDauerMin & "'," & Terminal_ID & ")"
                 SendSQL(Cmd)
             Else
-                Cmd = "insert into Termine (Termin_GUID,Termin_Angelegt_Am) VALUES ('" & mTermin_GUID & "','" & Now & "','" & TerminStandardDauerMin & "')"
+                Cmd = "insert into Termine (Termin_GUID,Termin_Angelegt_Am,Termin_Dauer,Termin_Angelegt_von_Terminal_ID) VALUES ('" & mTermin_GUID & "','" & Now & "','" & TerminStandardDauerMin & "'," & Terminal_ID & ")"
                 SendSQL(Cmd)
             End If
 
@@ -290,7 +290,8 @@ Public Class Termin
         ' Text fields have quotes doubled, and the date is written in the current culture
         ' format.
         cmd = "Update Termine Set Termin_GUID='',Termin_Kunde_ID=" & Me.mTermin_Kunde_ID & ",Termin_Anlass_ID=" & Me.mTermin_Anlass_ID & ",Termin_VonDatumUhrzeit='" & Me.mTermin_VonDatumUhrzeit & "',Termin_FreierGastname='" & Replace(Me.mTermin_FreierGastname, "'", "''") & "',Termin_Telefonnummer='" & Replace(Me.mTermin_Telefonnummer, "'", "''") & "',Termin_Bemerkung='" & Replace(Me.mTermin_Bemerkung, "'", "''") & "',Termin_Dauer=" & Me.mTermin_Dauer & ",Termin_Anzahl_Personen=" & Me.mTermin_Anzahl_Personen & ",Termin_Angelegt_von_ID=" & Me.mTermin_Angelegt_von_ID & ",Termin_Wahrgenommen=" & Me.mTermin_Wahrgenommen & ",Termin_Raumreservierung=" & Me.mTermin_Raumreservierung & ",Termin_Angelegt_von_Terminal_ID=" & Me.mTermin_Angelegt_von_Terminal_ID & " where Termin_ID=" & Me.mTermin_ID
-        SendSQL(cmd)
+        ' The update's error text, "" when it was written, is what Save returns.
+        Save = SendSQL(cmd)
         ' Old assignments are removed first so that tables dropped from the list do not stay
         ' linked.
         SendSQL("Delete from TermineToTische where TTisch_Termin_ID=" & Me.mTermin_ID)

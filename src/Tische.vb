@@ -40,11 +40,11 @@ Public Class Tische
             Me.mTisch_Pos_Left = rs.Fields("Tisch_Pos_Left").Value
             Me.mTisch_Pos_Height = rs.Fields("Tisch_Pos_Height").Value
             Me.mTisch_Pos_Width = rs.Fields("Tisch_Pos_Width").Value
-
-            'aufräumen
-            rs.Close()
-            rs = Nothing
         End If
+
+        'aufräumen
+        rs.Close()
+        rs = Nothing
 
     End Sub
 
@@ -138,6 +138,10 @@ Public Class Tische
             Dim rs As New ADODB.Recordset
 
             Dim mKunde_Name As String
+
+            ' Each read counts afresh, so a second read does not add the guests again.
+            Me.mGetPersonenVomTisch = 0
+            Me.mTischReservierungToolTip = ""
 
             ' With no window, only bookings starting exactly at mDateRange count.
             If mReservierungsZeitfenster = 0 Then

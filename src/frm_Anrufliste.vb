@@ -17,6 +17,7 @@ Public Class frm_Anrufliste
         ' The query text also serves as the DataSet table name, so Fill and Tables must get the
         ' same string or the grid binds to Nothing.
         adp.Fill(ds, strsql)
+        conn.Close()
         grid_CallList.DataSource = ds.Tables(strsql)
         adp = Nothing
         ds = Nothing

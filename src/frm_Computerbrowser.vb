@@ -27,8 +27,9 @@ Public Class frm_Computerbrowser
         For Each r In dt.Rows
             For Each c In dt.Columns
                 If c.ColumnName = "ServerName" Then
-                    ' The column check limits this to one entry per row, as server\instance.
-                    ListBox1.Items.Add(r(0) & "\" & r(1))
+                    ' The column check limits this to one entry per row, as server\instance, or the
+                    ' server alone for a default instance.
+                    ListBox1.Items.Add(r(0) & If(mNull(r(1)) = "", "", "\" & r(1)))
                 End If
             Next
         Next

@@ -97,6 +97,7 @@ Public Class frm_Dokumente
         Dim ds As New DataSet
         cn.Open()
         da.Fill(ds, "Dokumente")
+        cn.Close()
 
         Dim drRow As DataRow = ds.Tables("Dokumente").Rows(0)
 
@@ -138,6 +139,7 @@ Public Class frm_Dokumente
         connectionString.Open()
         objDataAdapter = New OleDb.OleDbDataAdapter(strSQL, connectionString)
         objDataAdapter.Fill(objDataTable)
+        connectionString.Close()
         grid_Dokumente.DataSource = objDataTable
         ' Each named column must exist in DokumenteView, or Columns returns Nothing and this line
         ' throws.
@@ -161,6 +163,7 @@ Public Class frm_Dokumente
     End Sub
 
     Private Sub Cmd_Löschen_Click(sender As Object, e As EventArgs) Handles cmd_Löschen.Click
+        If grid_Dokumente.CurrentRow Is Nothing Then Exit Sub
 
         ' Cells(0) is taken as the Dokument_ID, so DokumenteView must list that column first.
         SendSQL("Delete from dokumente where Dokument_id=" & grid_Dokumente.CurrentRow.Cells(0).Value)
@@ -178,6 +181,7 @@ Public Class frm_Dokumente
         OpenFileAndSave()
     End Sub
     Public Sub OpenFileAndSave()
+        If grid_Dokumente.CurrentRow Is Nothing Then Exit Sub
         OpenShellfile(ReceiveDokument(grid_Dokumente.CurrentRow.Cells(0).Value), False)
         Dim fi As New FileInfo(LastOpenFilename)
         Dim lastWriteTime As New Date

@@ -80,6 +80,7 @@ Public Class frm_KundeSuche
         ' The DataTable is named after the SQL text itself, so the lookup on the next line must
         ' use the same string.
         myDA.Fill(mySet, mySQL)
+        mySQLcon.Close()
         grid_Kunde.DataSource = mySet.Tables(mySQL)
         myDA = Nothing
         mySet = Nothing
@@ -91,6 +92,7 @@ Public Class frm_KundeSuche
     End Sub
 
     Private Sub cmd_Übernehmen_Click(sender As Object, e As EventArgs) Handles cmd_Übernehmen.Click
+        If grid_Kunde.CurrentRow Is Nothing Then Exit Sub
         Kunde_ID = grid_Kunde.CurrentRow.Cells(0).Value
         ' The window is hidden, not closed, so the opener can still read Kunde_ID afterwards.
         ' A dialog result ends ShowDialog under Mono too, where Hide leaves the opener disabled.
@@ -110,7 +112,7 @@ Public Class frm_KundeSuche
             Kunde_ID = grid_Kunde.CurrentRow.Cells(0).Value
 
             ' Any open frm_Kunden is closed first, so only the new detail window stays open.
-            For Each mFrm As Form In Application.OpenForms
+            For Each mFrm As Form In Application.OpenForms.OfType(Of Form).ToArray()
                 If mFrm.Name = "frm_Kunden" Then
                     mFrm.Hide()
                     mFrm.Close()
@@ -143,7 +145,7 @@ Public Class frm_KundeSuche
         Dim mySuche As frm_Kunden
 
 
-        For Each mFrm As Form In Application.OpenForms
+        For Each mFrm As Form In Application.OpenForms.OfType(Of Form).ToArray()
             If mFrm.Name = "frm_Kunden" Then
                 mFrm.Hide()
                 mFrm.Close()
@@ -160,7 +162,7 @@ Public Class frm_KundeSuche
     End Sub
 
     Private Sub grid_Kunde_KeyDown(sender As Object, e As KeyEventArgs) Handles grid_Kunde.KeyDown
-        If e.KeyCode = Keys.Enter Then
+        If e.KeyCode = Keys.Enter And grid_Kunde.CurrentRow IsNot Nothing Then
             'Übernehmen
             Kunde_ID = grid_Kunde.CurrentRow.Cells(0).Value
             DialogResult = DialogResult.OK

@@ -40,10 +40,12 @@ Public Class frm_Kunden
             Dim GUCheck As New ADODB.Recordset
             GUCheck = ReceiveSQL("Select Kunde_Kennwort from KundenView where Kunde_Kennwort='" & Replace(txt_Kennwort.Text, "'", "''") & "' and Kunde_ID<>" & Kunde_ID)
             If Not GUCheck.EOF Then
+                GUCheck.Close()
                 MsgBox("Diese Kennwort kann nicht verwendet werden !", MsgBoxStyle.Information)
                 Exit Sub
 
             End If
+            GUCheck.Close()
         End If
 
         Dim xx As New Kunde(False)
@@ -132,7 +134,7 @@ Public Class frm_Kunden
     End Sub
 
     Private Sub cmd_Suche_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_Suche.Click
-        For Each f As Form In Application.OpenForms
+        For Each f As Form In Application.OpenForms.OfType(Of Form).ToArray()
             If f.Name = "frm_KundeSuche" Then
                 f.Hide()
                 f.Close()
@@ -147,8 +149,8 @@ Public Class frm_Kunden
         frmSuche.ShowDialog()
         cmd_Neu.Enabled = False
         Kunde_ID = frmSuche.Kunde_ID
-        cmd_Neu.Enabled = True
         Call CancelAdd()
+        cmd_Neu.Enabled = True
         Call ShowKunde(frmSuche.Kunde_ID)
         Me.Show()
     End Sub

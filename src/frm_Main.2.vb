@@ -36,17 +36,20 @@ Partial Public Class frm_Main
         bMapcon.ConnectionString = ConnectStringADO
 '
         Dim eZeit As Double
-        ' Keeps retrying Open for up to 10 seconds. After that the failure is logged and End stops
-        ' the whole program.
+        ' Keeps retrying Open for up to 10 seconds, with a short pause between tries. After that the
+        ' failure is logged and goes to the caller.
         eZeit = DateAndTime.Timer
         Do
             If DateAndTime.Timer > eZeit + 10 Then
-                SetLog("ERROR in SQL connection => " & Err.Description)
-                End
+                Dim OpenError As String = "ERROR in SQL connection => " & Err.Description
+                SetLog(OpenError)
+                On Error GoTo 0
+                Throw New Exception(OpenError)
             End If
             Err.Clear()
             bMapcon.Open()
             If Err.Number = 0 Then Exit Do
+            Threading.Thread.Sleep(500)
         Loop
         SetLog("Connection open ok")
         '
@@ -142,6 +145,8 @@ Partial Public Class frm_Main
         End If
         ' The table is named by the full SQL text. mySQL must not change before the grid looks the
         ' table up by that same string.
+        ' Closed again before Fill, which then opens and closes it itself, also when the query fails.
+        bMapcon.Close()
         da.Fill(ds, mySQL)
         '
         '

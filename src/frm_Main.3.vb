@@ -3,7 +3,7 @@ Partial Public Class frm_Main
 
     Private Sub frm_Main_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Any failing step jumps to ERR_HANDLER and skips every later step. StartInit then stays
-        ' True, and the error is only written to the log.
+        ' True, so the error is logged and shown, and the program ends as at a failed first start.
         On Error GoTo ERR_HANDLER
         ' The Logs folder is created before the first SetLog call, so it has to stay the first
         ' step.
@@ -234,6 +234,8 @@ Partial Public Class frm_Main
         Exit Sub
 ERR_HANDLER:
         SetLog("ERROR => " & Err.Description)
+        MsgBox("Fehler beim Start => " & Err.Description, MsgBoxStyle.Critical)
+        End
     End Sub
 
 
@@ -391,18 +393,18 @@ ERR_HANDLER:
     End Sub
 
     ''' <summary>
-    ''' Deletes every Termine row with a non-empty Termin_GUID and every Kunden row with a non-empty
-    ''' Kunde_GUID. This runs on every start.
+    ''' Deletes this terminal's Termine rows with a non-empty Termin_GUID and its Kunden rows whose
+    ''' Kunde_GUID starts with its ID. This runs on every start.
     ''' </summary>
     Private Sub ClearTerminal()
         Dim mSQL As String
 
         SetLog("Clear Not completed items in database")
 
-        mSQL = "Delete from Termine where Termin_GUID<>''"
+        mSQL = "Delete from Termine where Termin_GUID<>'' and Termin_Angelegt_von_Terminal_ID=" & Terminal_ID
         SendSQL(mSQL)
 
-        mSQL = "Delete from Kunden where Kunde_GUID<>''"
+        mSQL = "Delete from Kunden where Kunde_GUID like '" & Terminal_ID & ":%'"
         SendSQL(mSQL)
     End Sub
 

@@ -475,16 +475,17 @@ Partial Public Class frm_Main
             ' use mDatum and ReservierungsZeitfenster.
             mgesamtPersonenReserviert = mRaum(pick_Temin.Value, mZeitfenster)
 
-            ' mRot is the free share in percent. With 40 seats and 10 reserved it is 75, and it
-            ' exceeds 100 only when the reserved count is negative.
+            ' The room's default property gives its free seats, so mRot is the reserved share in
+            ' percent. With 40 seats and 10 free it is 75, and it exceeds 100 when the free count is
+            ' negative, that is when more persons are booked than the room has seats.
             mRot = If(mMaxPersonen = 0, 0, 100 * (mMaxPersonen - mgesamtPersonenReserviert) / mMaxPersonen)
             If mRot > 100 Then
                 lbl_Hinweis.Text = "Raum " & CStr(mRaum.Raum_Bezeichnung) & " überbucht !"
             End If
 
 
-            ' mFrei sums room capacities and mMaxFrei sums reserved persons across all rooms. The
-            ' status label and the Ohne Platz bar below read them in that sense.
+            ' mFrei sums room capacities and mMaxFrei sums the rooms' free seats. The status label
+            ' and the Ohne Platz bar below read them in that sense.
             mFrei += mMaxPersonen
             mMaxFrei += mgesamtPersonenReserviert
 
@@ -496,8 +497,8 @@ Partial Public Class frm_Main
                 bar = CType(pbPersonen, XpProgressBar)
 
                 If pbPersonen.Tag = mRaum.Raum_ID Then
-                    ' The room bar shows free seats. With 40 seats and 10 reserved, it reads "30 /
-                    ' 40" with the position at 30.
+                    ' The room bar shows booked seats. With 40 seats and 10 free, it reads "30 / 40"
+                    ' with the position at 30.
                     bar.Position = mMaxPersonen - mgesamtPersonenReserviert
                     bar.Text = mRaum.Raum_Bezeichnung & " " & CStr(mMaxPersonen - mgesamtPersonenReserviert) & " / " & mMaxPersonen
                     Exit For

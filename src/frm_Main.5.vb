@@ -33,8 +33,9 @@ Partial Public Class frm_Main
         End If
         Exit Function
 ErrorHandler:
-
+        File?.Close()
         SetLog("ERROR => Update Error " & Err.Description)
+        If NoMessage = False Then MsgBox("Fehler beim Update => " & Err.Description, MsgBoxStyle.Critical, "Update")
     End Function
     Private Sub UpdatecheckToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles UpdatecheckToolStripMenuItem.Click
         CheckForUpdate()
@@ -223,6 +224,7 @@ ErrorHandler:
         If EmpGrid.Rows.Count = 0 Then Exit Sub
         Dim DrawWidth As Integer = CInt(PrintDocument1.DefaultPageSettings.PrintableArea.Top)
         Dim myBrush As New SolidBrush(Color.Black)
+        Dim myFont As New Font("arial", 9)
 
         Dim LastCol As String = "Strasse"
         Dim sValue As String
@@ -230,9 +232,9 @@ ErrorHandler:
         Dim iHeight As Integer
         Dim iX As Integer = PrintDocument1.PrinterSettings.DefaultPageSettings.Margins.Top
         Dim iY As Integer = PrintDocument1.PrinterSettings.DefaultPageSettings.Margins.Left
-        e.Graphics.DrawString(Now(), New Font("arial", 9), myBrush, iY, iX - 30)
+        e.Graphics.DrawString(Now(), myFont, myBrush, iY, iX - 30)
         'Print Page Count
-        e.Graphics.DrawString("Seite " & SiteCounter, New Font("arial", 9), myBrush, PrintDocument1.PrinterSettings.DefaultPageSettings.Margins.Left + PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.Width, iX - 30)
+        e.Graphics.DrawString("Seite " & SiteCounter, myFont, myBrush, PrintDocument1.PrinterSettings.DefaultPageSettings.Margins.Left + PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.Width, iX - 30)
 
         Dim i As Integer
         Dim j As Long
@@ -244,7 +246,7 @@ ErrorHandler:
                 sValue = EmpGrid.Columns(i).HeaderText
                 iWidth = EmpGrid.Rows(0).Cells(i).Size.Width + 4
                 iHeight = EmpGrid.Rows(0).Cells(i).Size.Height
-                e.Graphics.DrawString(sValue, New Font("arial", 9), myBrush, iY + 2, iX + 4)
+                e.Graphics.DrawString(sValue, myFont, myBrush, iY + 2, iX + 4)
                 e.Graphics.DrawRectangle(Pens.Silver, iY, iX, iWidth, iHeight)
                 iY += iWidth
             End If
@@ -272,7 +274,7 @@ ErrorHandler:
 
                     iWidth = EmpGrid.Rows(CurrentRow).Cells(i).Size.Width + 4
                     iHeight = EmpGrid.Rows(CurrentRow).Cells(i).Size.Height
-                    e.Graphics.DrawString(sValue, New Font("arial", 9), myBrush, iY + 2, iX + 4)
+                    e.Graphics.DrawString(sValue, myFont, myBrush, iY + 2, iX + 4)
                     e.Graphics.DrawRectangle(Pens.Silver, iY, iX, iWidth, iHeight)
                     iY += iWidth
                 End If
@@ -283,6 +285,7 @@ ErrorHandler:
             If iX > e.MarginBounds.Height - 200.0F Then
                 e.HasMorePages = True
                 SiteCounter = SiteCounter + 1
+                myFont.Dispose() : myBrush.Dispose()
                 Exit Sub
             Else
                 e.HasMorePages = False
@@ -292,6 +295,7 @@ ErrorHandler:
 
 
         e.HasMorePages = False
+        myFont.Dispose() : myBrush.Dispose()
     End Sub
     Private Sub PrintDocument1_BeginPrint(sender As Object, e As PrintEventArgs)
         CurrentRow = 0

@@ -226,7 +226,7 @@ Public Class frm_NeuerTermin
         ' DatePickerPos picks the step: 1 day, 2 month, 3 year, 4 hour, 5 fifteen minutes. Handled
         ' stops the picker from also applying its own step.
         If e.KeyCode = Keys.Up Then
-            If DatePickerPos = 3 Then DatePickerPos = 1
+            If DatePickerPos = 6 Then DatePickerPos = 1
             Select Case DatePickerPos
                 Case 1
                     pick_Temin.Value = pick_Temin.Value.AddDays(+1)
@@ -352,7 +352,7 @@ Public Class frm_NeuerTermin
             Exit Sub
         End If
 
-        If com_Anzahl.SelectedItem.key = "" Then
+        If com_Anzahl.SelectedItem Is Nothing OrElse com_Anzahl.SelectedItem.key = "" Then
             MsgBox("Gästezahl wurde nicht ausgewählt !", MsgBoxStyle.Critical)
             Exit Sub
         End If
@@ -387,7 +387,10 @@ Public Class frm_NeuerTermin
                    & Format(pick_Temin.Value, "dd.MM.yy HH:mm"), MsgBoxStyle.Information)
         End If
 
-        oTermin.Save()
+        If oTermin.Save() <> "" Then
+            MsgBox("Reservierung wurde nicht gespeichert !", MsgBoxStyle.Critical)
+            Exit Sub
+        End If
         FormOpener.LoadTerminTabelle("", Termin_ID, 0, oTermin.Termin_VonDatumUhrzeit, 0, False, CLng(FormOpener.tab_Räume.SelectedTab.Tag), False, False, False)
         FormOpener.tim_RefreshTische.Enabled = True
         Me.Close()

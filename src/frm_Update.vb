@@ -29,6 +29,9 @@ Public Class frm_Update
             sql = "Update Termine set Termin_Raumreservierung=0 where Termin_ID=" & terminID
             SendSQL(sql)
             If Result.Fields("Termin_Raum_ID").Value > 0 And Result.Fields("Termin_Tisch_ID").Value = 0 And mNull(Result.Fields("Termin_TischCollection").Value) = "" Then
+                ' A booking with a room but no table gets no links, and none from the booking
+                ' before it.
+                TischeString = ""
             Else
 
                 If (Result.Fields("Termin_Raum_ID").Value > 0 And Result.Fields("Termin_Tisch_ID").Value = 0) Then
@@ -63,6 +66,7 @@ Public Class frm_Update
             Result.MoveNext()
 
         End While
+        Result.Close()
 
         MsgBox("Fertig")
 

@@ -75,7 +75,8 @@ Public Class frm_Webserver
             For i = 0 To UBound(mSplit)
                 mSubSplit = Split(mSplit(i), "=")
                 If UBound(mSubSplit) > 0 Then
-                    mItemList.Add(New MyItem(mSubSplit(0), mSubSplit(1)))
+                    ' Each value is decoded on its own, after the split, so an encoded & or = stays in it.
+                    mItemList.Add(New MyItem(mSubSplit(0), HttpUtility.UrlDecode(mSubSplit(1), Encoding.GetEncoding("ISO-8859-1"))))
                 End If
             Next
             Return mItemList
@@ -148,10 +149,6 @@ Public Class frm_Webserver
                     extension = Path.GetExtension(items(UBound(items)).ToUpper())
                     displayMessage = Not validExtensions.Contains(extension)
                 End If
-                Dim Unicodec As Encoding = Encoding.GetEncoding("ISO-8859-1")
-                Dim mmPath As String = HttpUtility.UrlDecode(querystring, Unicodec)
-                querystring = mmPath
-
                 If Not displayMessage AndAlso (GetContentType(extension) = "image/png" Or GetContentType(extension) = "application/pdf" Or GetContentType(extension) = "application/msexcel" Or GetContentType(extension) = "application/msword" Or GetContentType(extension) = "text/plain" Or GetContentType(extension) = "image/jpeg") Then
                     response.AddHeader("Cache-Control", "no-cache")
                     response.AddHeader("Pragma", "no-cache")
@@ -168,6 +165,7 @@ Public Class frm_Webserver
                         Dim length As Long
                         conn.Open()
                         da.Fill(ds, "Dokumente")
+                        conn.Close()
                         dRow = ds.Tables("Dokumente").Rows(0)
                         binary = CType(dRow.Item("Dokument_Name"), String)
                         data = dRow.Item("Dokument")
@@ -267,7 +265,7 @@ Public Class frm_Webserver
                                 For Each mmTisch In mmTischListe
                                     mT = mT & mmTisch.Tisch_ID & ","
                                 Next
-                                mT = Strings.Left(mT, Len(mT) - 1)
+                                If mT <> "" Then mT = Strings.Left(mT, Len(mT) - 1)
                                 mTermin.Termin_Tischcollection = mT
                                 mTermin.Termin_Anzahl_Personen = GetTischMaxPersonenFromCollection(mT)
                             End If
@@ -364,7 +362,7 @@ Public Class frm_Webserver
                         End If
 
                         buffer = Replace(buffer, "@@KUNDENLISTE@@", GetKundenliste(False))
-                        buffer = Replace(buffer, "@@PROGRESS@@", GetKundenliste(False))
+                        buffer = Replace(buffer, "@@PROGRESS@@", "")
 
                         If mmAnzeigeAlle = False Then buffer = Replace(buffer, "@@SUBMITSAVE@@", HTMLButtonSubmitLoad("Speichern", "Speichern"))
                         buffer = Replace(buffer, "@@SUBMITSAVE@@", "")
@@ -402,6 +400,7 @@ Public Class frm_Webserver
     End Sub
 
     Protected Overrides Sub OnLoad(e As EventArgs)
+        MyBase.OnLoad(e)
         mainThread = New Thread(New ThreadStart(AddressOf mainRequestLoop))
         mainThread.Start()
     End Sub
@@ -414,24 +413,24 @@ Public Class frm_Webserver
             BeginInvoke(New updateListBoxHandler(AddressOf UpdateListBox), {msg})
         Else
             SetLog(msg)
-        End If
-        If InStr(msg, "ERROR") > 0 Then
-            frm_Main.lbl_Webserver.BackColor = Color.OrangeRed
+            If InStr(msg, "ERROR") > 0 Then
+                frm_Main.lbl_Webserver.BackColor = Color.OrangeRed
+            End If
         End If
     End Sub
     Private Sub mainRequestLoop()
-        listener = New HttpListener()
-        listener.Prefixes.Add("http://*:" + Port.ToString() + "/" + basePath + "/")
-        listener.Start()
         Dim tt() As System.Net.IPAddress
         Dim tte As System.Net.IPAddress
-        tt = System.Net.Dns.GetHostByName(System.Net.Dns.GetHostName()).AddressList
-
-        tte = tt(0)
-        WebserverAccessUrl = "Http://" & tte.ToString & ":" & Port.ToString & "/web/index.htm"
-
-        UpdateListBox("Init webserver with url " & WebserverAccessUrl)
         Try
+            listener = New HttpListener()
+            listener.Prefixes.Add("http://*:" + Port.ToString() + "/" + basePath + "/")
+            listener.Start()
+            tt = System.Net.Dns.GetHostByName(System.Net.Dns.GetHostName()).AddressList
+
+            tte = tt(0)
+            WebserverAccessUrl = "Http://" & tte.ToString & ":" & Port.ToString & "/web/index.htm"
+
+            UpdateListBox("Init webserver with url " & WebserverAccessUrl)
             While True
                 Dim httpContext = listener.GetContext()
                 'alle Zugriffe auf WEB Siten wird hier untergebutter
@@ -444,9 +443,9 @@ Public Class frm_Webserver
         Catch ex As Exception
             UpdateListBox("ERROR Init webserver failed => " & ex.ToString)
 
-            Dim netsh As String = "netsh Http add urlacl url=http: //*:" & Port & "/" & basePath & "/ user=%computername%\%username%"
+            Dim netsh As String = "netsh Http add urlacl url=http://*:" & Port & "/" & basePath & "/ user=%computername%\%username%"
             UpdateListBox("ERROR Init webserver failed set => " & netsh)
-            frm_Main.lbl_Webserver.BackColor = Color.OrangeRed
+            BeginInvoke(Sub() frm_Main.lbl_Webserver.BackColor = Color.OrangeRed)
             ' the listener was closed, so just exit.
             Return
         End Try

@@ -45,6 +45,7 @@ Public Class frm_ZeiterfassungUebersicht
         ' The table is keyed by the SQL text, so Fill and the Tables lookup must use the same
         ' string.
         DA.Fill(DB, sqlSelect)
+        Con.Close()
         grid_Zeiterfassung.DefaultCellStyle.Font = New Drawing.Font("Arial", 12)
         ' The rows are made as high as the font's line: Mono draws no text that does not fit.
         grid_Zeiterfassung.RowTemplate.Height = grid_Zeiterfassung.DefaultCellStyle.Font.Height + 9

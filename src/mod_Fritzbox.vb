@@ -12,12 +12,12 @@ Module mod_Fritzbox
     ''' </summary>
     Public Function GetLastCall(Optional mFromDateTime As DateTime = #12:00:00 AM#, Optional mForceUseLastNumber As Boolean = False) As String
         Dim mSQLCMD As String
-        If Not IsNothing(mFromDateTime) Then
+        If mFromDateTime <> Date.MinValue Then
             ' The time is compared as text in dd.MM.yyyy HH:mm:ss form, so the query depends on
             ' the database reading that format as a date.
             mSQLCMD = "Select top 1 Call_CallerNumber,Call_ID from Call Where Call_DateFromSystemTime>='" & Format(mFromDateTime, "dd.MM.yyyy HH:mm:ss") & "' #3 order by Call_DateFromSystemTime desc"
         Else
-            mSQLCMD = "Select top 1 Call_CallerNumber,Call_ID from Call #3 order by Call_DateFromSystemTime desc"
+            mSQLCMD = "Select top 1 Call_CallerNumber,Call_ID from Call Where 1=1 #3 order by Call_DateFromSystemTime desc"
         End If
         ' Unless forced, calls already marked handled are skipped, so repeated calls move on to
         ' the next unhandled number.

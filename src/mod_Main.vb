@@ -111,6 +111,8 @@ Module mod_Main
         Connection.Close()
         Connection = Nothing
 
+        ' Returns "" on success and the error's text on failure, so callers can tell the two apart.
+        SendSQL = Err.Description
         If Err.Number = 0 Then
             mMessage = "SQL Select successfully => " & msql
             SetLog(mMessage)
@@ -146,7 +148,9 @@ Module mod_Main
                 mMessage = "ERROR in SQL Select => " & mSQL & " " & Err.Description
                 SetLog(mMessage)
                 Cursor.Current = Cursors.Default
-                End
+                ' The error goes to the caller instead of ending the program.
+                On Error GoTo 0
+                Throw New Exception(mMessage)
             End If
 
             Err.Clear()
@@ -170,7 +174,8 @@ Module mod_Main
                 Cursor.Current = Cursors.Default
                 Exit Do
             Else
-
+                ' A short pause before the next try, so a failing query is not sent in a tight loop.
+                Threading.Thread.Sleep(500)
             End If
 
         Loop
@@ -231,7 +236,9 @@ Module mod_Main
 
                 FileSystem.FileClose(3)
 
-                If Err.Number = 0 Then
+                ' A file that cannot be written after 20 tries is given up, so the program goes on.
+                I = I + 1
+                If Err.Number = 0 Or I > 20 Then
                     Exit Do
                 End If
 
@@ -241,6 +248,7 @@ Module mod_Main
             frm_Log.lis_LogJobError.Items.Add(Now & " " & myLog)
         End If
 
+        I = 0
         Do
             Err.Clear()
             FileSystem.FileOpen(1, GetAppPath() & "\Logs" & Replace("\" & Today, ".", "-") & mySuffix & ".txt", OpenMode.Append)
@@ -252,7 +260,8 @@ Module mod_Main
 
             FileSystem.FileClose(1)
 
-            If Err.Number = 0 Then
+            I = I + 1
+            If Err.Number = 0 Or I > 20 Then
                 Exit Do
             End If
 
@@ -294,17 +303,19 @@ Module mod_Main
         Dim ZweiTische As String
         Dim ZweiTischID As String
 
-        ZweiTischID = mCollection
+        ' Spaces and leading or trailing commas are dropped, and an empty list has no seats.
+        ZweiTischID = Trim(NurZahlenListe(mCollection)).Trim(","c, " "c)
+        If ZweiTischID = "" Then Return 0
 
         Dim mSQL As String
         mSQL = "SELECT sum(StammdatenTische.Tisch_MaxPersonen) as PersonenSumme " _
             & "FROM StammdatenTische " _
-            & "where Tisch_ID in  (" & NurZahlenListe(mCollection) & ")"
+            & "where Tisch_ID in  (" & ZweiTischID & ")"
 
         rs = ReceiveSQL(mSQL)
 
         If rs.EOF = False Then
-            GetTischMaxPersonenFromCollection = rs.Fields("PersonenSumme").Value
+            GetTischMaxPersonenFromCollection = Val(mNull(rs.Fields("PersonenSumme").Value))
         Else
             GetTischMaxPersonenFromCollection = 0
         End If
@@ -461,6 +472,7 @@ Module mod_Main
             .Connection = Connect
             .ExecuteNonQuery()
         End With
+        Connect.Close()
         If fs.FileExists(PathDatabaseBackup) Then
             fs.MoveFile(PathDatabaseBackup, DatabaseBackupPath & "\" & IO.Path.GetFileName(PathDatabaseBackup))
         End If
@@ -476,6 +488,7 @@ Module mod_Main
 
         ' Fehlermeldung anzeigen...
 Fehler:
+        If Connect IsNot Nothing Then Connect.Close()
         SetLog("ERROR => make backup failed with error " & Err.Description)
         If mHideMessage = False Then
             MsgBox("Fehler beim Backup => " & Err.Description, vbInformation)
@@ -499,6 +512,7 @@ Fehler:
                 .Connection = Connect1
                 .ExecuteNonQuery()
             End With
+            Connect1.Close()
 
             Exit Sub
 
@@ -516,6 +530,7 @@ Fehler:
             .Connection = Connect
             .ExecuteNonQuery()
         End With
+        Connect.Close()
 
         MsgBox("Datenbank Restore von " & RestorePath1 & " erfolgreich", vbInformation)
 
@@ -574,6 +589,7 @@ Fehler:
         myArray = UpdateSQLSkripts(GetAppPath() & "\SQLUpdates", "*.sql", False)
 
         For I = 0 To myArray.Count - 1
+            Dim ScriptFailed As Boolean = False
             myMessage = "Update script " & myArray(I)
 
             SetLog(myMessage)
@@ -587,16 +603,19 @@ Fehler:
                 .CommandType = CommandType.Text
 
                 Dim SR As New IO.StreamReader(myArray(I), System.Text.Encoding.Default)
-                .CommandText = SR.ReadToEnd.Replace("GO", "#")
+                .CommandText = SR.ReadToEnd
                 SR.Close()
 
                 Dim Befehle() As String
 
-                Befehle = .CommandText.Split("#")
+                ' Batches end at a line that holds only GO.
+                Befehle = Text.RegularExpressions.Regex.Split(.CommandText, "^\s*GO\s*$", Text.RegularExpressions.RegexOptions.Multiline)
                 .Connection = Connect1
 
                 Dim J As Integer
                 For J = 0 To Befehle.Length - 1
+                    ' A batch of blanks only, as after the last GO, is not sent.
+                    If Befehle(J).Trim() = "" Then Continue For
 
                     On Error Resume Next
                     Err.Clear()
@@ -606,18 +625,19 @@ Fehler:
                     If Err.Number = 0 Then
                         myMessage = "Script execute successfully " & myArray(I)
                         SetLog(myMessage)
-
-                        fs.DeleteFile(myArray(I), True)
-
                     Else
+                        ScriptFailed = True
                         myMessage = "ERROR => Script " & myArray(I)
                         SetLog(myMessage)
                     End If
                     On Error GoTo 0
 
                 Next
+                ' The script is deleted only when none of its batches failed.
+                If Not ScriptFailed Then fs.DeleteFile(myArray(I), True)
 
             End With
+            Connect1.Close()
 
         Next
 
@@ -661,7 +681,7 @@ Fehler:
         IsKennwortAdminKennwort = False
 
         Do Until rs.EOF
-            If String.Compare(mNull(rs.Fields("Kunde_Kennwort").Value), mString, StringComparison.CurrentCultureIgnoreCase) = 0 Then
+            If String.Equals(mNull(rs.Fields("Kunde_Kennwort").Value), mString, StringComparison.Ordinal) Then
                 IsKennwortAdminKennwort = True
                 Exit Do
             End If
@@ -744,7 +764,7 @@ Fehler:
         Dim seconds As String = min Mod 60
         min = (min - seconds) / 60
         Dim mins As String = min Mod 60
-        min = (min - seconds - mins) / 60
+        min = (min - mins) / 60
         Dim hours As String = min Mod 60
 
         If Len(seconds) < 2 Then
@@ -784,15 +804,14 @@ Fehler:
             Dim values(grid_Tmp.Columns.Count - 1) As String
 
             If rowIndex.Equals(0) Then
+                ' Hidden columns are left out unless mShowHiddenColumns is set.
                 For I = 0 To grid_Tmp.Columns.Count - 1
-                    If grid_Tmp.Columns(I).Visible = mShowHiddenColumns Then
-                        values(I) = grid_Tmp.Columns(I).HeaderText
-                    Else
+                    If grid_Tmp.Columns(I).Visible Or mShowHiddenColumns Then
                         values(ColumnsVisibleCount) = grid_Tmp.Columns(I).HeaderText
                         ColumnsVisibleCount = ColumnsVisibleCount + 1
                     End If
                 Next
-                sb.AppendLine(String.Join(Delimiter, values))
+                sb.AppendLine(String.Join(Delimiter, values, 0, CInt(ColumnsVisibleCount)))
             End If
 
             ColumnsVisibleCount = 0
@@ -800,16 +819,14 @@ Fehler:
             For colIndex As Integer = 0 To grid_Tmp.Columns.Count - 1
                 'Use whatever property Or format opts you want here.
                 If grid_Tmp.Rows(rowIndex).IsNewRow = False Then
-                    If grid_Tmp.Columns(colIndex).Visible = mShowHiddenColumns Then
-                        values(colIndex) = Convert.ToString(grid_Tmp.Item(colIndex, rowIndex).Value)
-                    Else
+                    If grid_Tmp.Columns(colIndex).Visible Or mShowHiddenColumns Then
                         values(ColumnsVisibleCount) = Convert.ToString(grid_Tmp.Item(colIndex, rowIndex).Value)
                         ColumnsVisibleCount = ColumnsVisibleCount + 1
                     End If
                 End If
             Next
             If grid_Tmp.Rows(rowIndex).IsNewRow = False Then
-                sb.AppendLine(String.Join(Delimiter, values))
+                sb.AppendLine(String.Join(Delimiter, values, 0, CInt(ColumnsVisibleCount)))
             End If
         Next
 
@@ -909,7 +926,8 @@ Fehler:
 
             objLabel.Text = mText
 
-            intFormatWidth = objLabel.Width
+            ' A label made in code does not size itself, so the width its text needs is asked for.
+            intFormatWidth = objLabel.PreferredWidth
             'IF THE TEXT WIDTH OF THE LABEL (AND FONT SIZE) AT THIS
             'POINT IN THE FONT SIZE LOOP FITS INSIDE THE DETECTOR
             'SIZE, THEN USE THAT FONT SIZE

@@ -12,6 +12,7 @@ Module mod_Webserver
             mRS.MoveNext()
         Loop
         mDropdown = mDropdown & "</select>"
+        mRS.Close()
         Return mDropdown
     End Function
     Public Function HTMLDropdowCounternLoad(mFieldNameHTML As String, mMin As Long, mMax As Long, mStandard As Long) As String
@@ -67,9 +68,9 @@ Module mod_Webserver
 
         Do Until mRS.EOF
             If mGetMitarbeiter = True Then
-                mKundenliste = mKundenliste & "<option value='" & mRS.Fields("Kunde_Name").Value & " - " & mRS.Fields("Kunde_Wohnort").Value & " - " & mRS.Fields("Kunde_Strasse").Value & " - #" & mRS.Fields("Kunde_ID").Value & "#' />"
+                mKundenliste = mKundenliste & "<option value='" & Web.HttpUtility.HtmlEncode(mRS.Fields("Kunde_Name").Value & " - " & mRS.Fields("Kunde_Wohnort").Value & " - " & mRS.Fields("Kunde_Strasse").Value) & " - #" & mRS.Fields("Kunde_ID").Value & "#' />"
             Else
-                mKundenliste = mKundenliste & "<option value='" & mRS.Fields("Kunde_Name").Value & " - " & mRS.Fields("Kunde_Wohnort").Value & " - " & mRS.Fields("Kunde_Strasse").Value & " - #" & mRS.Fields("Kunde_ID").Value & "#' />"
+                mKundenliste = mKundenliste & "<option value='" & Web.HttpUtility.HtmlEncode(mRS.Fields("Kunde_Name").Value & " - " & mRS.Fields("Kunde_Wohnort").Value & " - " & mRS.Fields("Kunde_Strasse").Value) & " - #" & mRS.Fields("Kunde_ID").Value & "#' />"
             End If
             mKundenliste = Replace(mKundenliste, " -  -", "")
             mRS.MoveNext()
@@ -115,7 +116,7 @@ Module mod_Webserver
         Dim mSQLDoku As String = "Select * from DokumenteView where Termin_ID=" & CLng(mTermin_ID) & " and Dokument_Deaktiviert=0"
         mDokuments = ReceiveSQL(mSQLDoku)
         Do Until mDokuments.EOF
-            mDokumentenHTML = mDokumentenHTML & "<A HREF='" & mDokuments.Fields("Dokument_Name").Value & "?DID=" & mDokuments.Fields("Dokument_ID").Value & "' type='" & GetContentType(mDokuments.Fields("Dokument_Name").Value) & "'><FONT FACE='Arial' SIZE=2>" & mDokuments.Fields("Dokument_Name").Value & "</FONT></A>&nbsp;&nbsp;"
+            mDokumentenHTML = mDokumentenHTML & "<A HREF='" & Uri.EscapeDataString(mDokuments.Fields("Dokument_Name").Value) & "?DID=" & mDokuments.Fields("Dokument_ID").Value & "' type='" & GetContentType(mDokuments.Fields("Dokument_Name").Value) & "'><FONT FACE='Arial' SIZE=2>" & Web.HttpUtility.HtmlEncode(mDokuments.Fields("Dokument_Name").Value) & "</FONT></A>&nbsp;&nbsp;"
             mDokuments.MoveNext()
         Loop
         mDokuments.Close()

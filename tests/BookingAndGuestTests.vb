@@ -155,14 +155,57 @@ Public Class BookingAndGuestTests
                  Main.ToolStripMenuItem1.PerformClick()
              End Sub)
         Dim Csv = New IO.DirectoryInfo(IO.Path.Combine(GetAppPath(), "tmp")).GetFiles("*Reservierungen.csv").Where(Function(F) F.LastWriteTime >= Before).Single()
-        Assert.Contains("Export", IO.File.ReadAllText(Csv.FullName))
+        Dim Lines = IO.File.ReadAllLines(Csv.FullName)
+        ' Only the shown columns are written, each under its own header.
+        Dim Shown = Main.grid_Termine.Columns.Cast(Of DataGridViewColumn).Where(Function(C) C.Visible).Select(Function(C) C.HeaderText)
+        Assert.Equal(Shown, Lines(0).Split(";"c))
+        Assert.Equal("Export", Lines(1).Split(";"c)(Array.IndexOf(Lines(0).Split(";"c), "Name")))
+    End Sub
+
+    <Fact>
+    Public Sub GuestWindowsCloseTheirTwinsAndSearchDropsTheUnsavedGuest()
+        Dim Draft As Long
+        Dim Poll As New Timer With {.Interval = 200}
+        AddHandler Poll.Tick, Sub()
+                                  For Each Dialog In Application.OpenForms.Cast(Of Form).Where(Function(F) F.Modal AndAlso F.Visible).ToArray()
+                                      Dialog.Close()
+                                  Next
+                              End Sub
+        OnUi(Sub()
+                 Poll.Start()
+                 ' Suche from a new guest closes the open guest list and drops the unsaved guest.
+                 Dim List As New frm_KundeSuche
+                 List.Show()
+                 Dim Edit As New frm_Kunden With {.Kunde_Neu = True}
+                 Edit.Show()
+                 Draft = Edit.Kunde_ID
+                 Edit.cmd_Suche.PerformClick()
+                 Assert.True(List.IsDisposed)
+                 Edit.Close()
+                 ' Neu in a guest list closes the open guest window first.
+                 Dim Other As New frm_Kunden
+                 Other.Show()
+                 Dim List2 As New frm_KundeSuche
+                 List2.Show()
+                 List2.cmd_Neu.PerformClick()
+                 Assert.True(Other.IsDisposed)
+                 ' Übernehmen with nothing found takes nothing.
+                 List2.KundenTabelle("Niemand-gefunden")
+                 List2.cmd_Übernehmen.PerformClick()
+                 Assert.Equal(DialogResult.None, List2.DialogResult)
+                 List2.Close()
+                 Poll.Stop()
+             End Sub)
+        Dim Dropped As New Kunde
+        Dropped.LoadKundeWithID(Draft)
+        Assert.Equal(0L, Dropped.Kunden_ID)
     End Sub
 
     <Fact>
     Public Sub OnlyTheAdministratorsPasswordOpensTheAdministration()
         TestDatabase.Use()
         Assert.True(IsKennwortAdminKennwort("admin"))
-        Assert.True(IsKennwortAdminKennwort("ADMIN"))
+        Assert.False(IsKennwortAdminKennwort("ADMIN"))
         Assert.False(IsKennwortAdminKennwort("falsch"))
         Assert.False(IsKennwortAdminKennwort(""))
     End Sub

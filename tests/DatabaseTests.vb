@@ -44,9 +44,39 @@ Public Class DatabaseTests
         Assert.Equal(Room.Raum_MaxPersonen - 3, Room(#3/10/2031 5:00:00 PM#, 120))
         Assert.Equal(Room.Raum_MaxPersonen, Room(#3/10/2031 3:00:00 PM#, 120))
         Assert.Equal(3L, Table.GetPersonenVomTisch(#3/10/2031 5:00:00 PM#, 0, 120, 1, 3))
+        ' A second read counts the same guests, not twice as many.
+        Assert.Equal(3L, Table.GetPersonenVomTisch(#3/10/2031 5:00:00 PM#, 0, 120, 1, 3))
         Assert.Equal(0L, New Tische(1).GetPersonenVomTisch(#3/10/2031 5:00:00 PM#, 0, 120, 1, 1))
         ' Without a window the whole day counts.
         Assert.Equal(Room.Raum_MaxPersonen - 3, Room(#3/10/2031 9:00:00 AM#, 0))
+    End Sub
+
+    <Fact>
+    Public Sub BookingStartedWithoutDateHasNoDateButTheStandardDuration()
+        Dim Draft As New Termin(True, Nothing)
+        Dim Row = ReceiveSQL("select Termin_VonDatumUhrzeit,Termin_Dauer from Termine where Termin_ID=" & Draft.Termin_ID)
+        Dim Start = Row.Fields("Termin_VonDatumUhrzeit").Value
+        Dim Duration = Row.Fields("Termin_Dauer").Value
+        Row.Close()
+        SendSQL("delete from Termine where Termin_ID=" & Draft.Termin_ID)
+        Assert.True(IsDBNull(Start))
+        Assert.Equal(TerminStandardDauerMin, CLng(Duration))
+    End Sub
+
+    <Fact>
+    Public Sub SeatsOfATableListAndMinutesAsTime()
+        ' Table lists come with a trailing comma or empty, as the other helpers take them.
+        Assert.Equal(New Tische(1).Tisch_MaxPersonen + New Tische(2).Tisch_MaxPersonen, GetTischMaxPersonenFromCollection("1,2,"))
+        Assert.Equal(0L, GetTischMaxPersonenFromCollection(""))
+        Assert.Equal("01:30", MinutesToTime(90.5))
+    End Sub
+
+    <Fact>
+    Public Sub FailedStatementsReportTheirError()
+        Assert.NotEqual("", CStr(SendSQL("insert into KeineTabelle (x) values (1)")))
+        Assert.Equal("", CStr(SendSQL("update Anlass set Anlass_text=Anlass_text where Anlass_ID=0")))
+        ' A query that keeps failing goes back to its caller instead of ending the program.
+        Assert.ThrowsAny(Of Exception)(Function() ReceiveSQL("select * from KeineTabelle"))
     End Sub
 
     <Fact>

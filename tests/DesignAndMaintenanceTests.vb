@@ -91,6 +91,9 @@ Public Class DesignAndMaintenanceTests
         Dim Backup = New IO.DirectoryInfo(DatabaseBackupPath.Replace("\", "/")).GetFiles("*.bak").OrderBy(Function(F) F.LastWriteTime).Last()
         SendSQL("insert into Termine (Termin_GUID,Termin_Angelegt_Am,Termin_VonDatumUhrzeit,Termin_Raum_ID,Termin_Tisch_ID,Termin_TischCollection,Termin_Anzahl_Personen) values ('alt','01.10.2031 10:00:00','01.11.2031 19:00:00',1,2,'3',4)")
         Dim Old = ReceiveSQL("select Termin_ID from Termine where Termin_GUID='alt'").Fields("Termin_ID").Value
+        ' A booking of a room with no table gets no tables, not those of the booking before it.
+        SendSQL("insert into Termine (Termin_GUID,Termin_Angelegt_Am,Termin_VonDatumUhrzeit,Termin_Raum_ID,Termin_Tisch_ID,Termin_TischCollection,Termin_Anzahl_Personen) values ('alt2','01.10.2031 10:00:00','02.11.2031 19:00:00',1,0,'',4)")
+        Dim RoomOnly = ReceiveSQL("select Termin_ID from Termine where Termin_GUID='alt2'").Fields("Termin_ID").Value
         Try
             OnUi(Sub()
                      Dim Form As New frm_Update
@@ -102,6 +105,8 @@ Public Class DesignAndMaintenanceTests
             Dim Rebuilt As New Termin
             Rebuilt.LoadTerminWithID(Old)
             Assert.Equal("2,3", Rebuilt.Termin_Tischcollection)
+            Rebuilt.LoadTerminWithID(RoomOnly)
+            Assert.Equal("", Rebuilt.Termin_Tischcollection)
         Finally
             DatabaseRestore(Backup.FullName, True)
         End Try
@@ -137,6 +142,62 @@ Public Class DesignAndMaintenanceTests
         mySettings.Settings_Zeitraum_Mittag_von = "11"
         mySettings.Settings_Zeitraum_Abends_bis = "22"
         mySettings.Save()
+    End Sub
+
+    <Fact>
+    Public Sub UpdateScriptsSplitAtGoLinesAndStayUntilEveryBatchRan()
+        Dim Scripts = IO.Path.Combine(GetAppPath(), "SQLUpdates")
+        Dim Done = IO.Path.Combine(Scripts, "900_Test.sql")
+        Dim Failing = IO.Path.Combine(Scripts, "901_Test.sql")
+        IO.File.WriteAllText(Done, "insert into Anlass (Anlass_text) values ('GOld #1')" & vbLf & "GO" & vbLf)
+        IO.File.WriteAllText(Failing, "insert into Anlass (Anlass_text) values ('Vorher')" & vbLf & "GO" & vbLf & "insert into KeineTabelle (x) values (1)" & vbLf)
+        UpdateDatabase()
+        Dim Found = ReceiveSQL("select Anlass_ID from Anlass where Anlass_text='GOld #1'")
+        Dim Inserted = Not Found.EOF
+        Found.Close()
+        SendSQL("delete from Anlass where Anlass_text in ('GOld #1','Vorher')")
+        Dim Kept = IO.File.Exists(Failing)
+        IO.File.Delete(Failing)
+        Assert.True(Inserted)
+        Assert.False(IO.File.Exists(Done))
+        Assert.True(Kept)
+    End Sub
+
+    <Fact>
+    Public Sub StartClearsOnlyThisTerminalsUnsavedRows()
+        Dim Own As New Termin(True, #5/5/2032 7:00:00 PM#)
+        Dim OwnGuest As New Kunde(True)
+        SendSQL("insert into Termine (Termin_GUID,Termin_Angelegt_Am,Termin_Angelegt_von_Terminal_ID) values ('fremd','01.10.2031 10:00:00',99)")
+        SendSQL("insert into Kunden (Kunde_GUID,Kunde_Angelegt_Am) values ('99:fremd','01.10.2031 10:00:00')")
+        Dim Clear = GetType(frm_Main).GetMethod("ClearTerminal", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        OnUi(Sub() Clear.Invoke(Main, Nothing))
+        Dim Foreign = ReceiveSQL("select Termin_ID from Termine where Termin_GUID='fremd'")
+        Dim BookingKept = Not Foreign.EOF
+        Foreign.Close()
+        Foreign = ReceiveSQL("select Kunde_ID from Kunden where Kunde_GUID='99:fremd'")
+        Dim GuestKept = Not Foreign.EOF
+        Foreign.Close()
+        SendSQL("delete from Termine where Termin_GUID='fremd'")
+        SendSQL("delete from Kunden where Kunde_GUID='99:fremd'")
+        Dim Gone As New Termin
+        Gone.LoadTerminWithID(Own.Termin_ID)
+        Dim GuestGone As New Kunde
+        GuestGone.LoadKundeWithID(OwnGuest.Kunden_ID)
+        Assert.Equal(0L, Gone.Termin_ID)
+        Assert.Equal(0L, GuestGone.Kunden_ID)
+        Assert.True(BookingKept)
+        Assert.True(GuestKept)
+    End Sub
+
+    <Fact>
+    Public Sub LogGoesOnWithoutItsFolder()
+        Dim Logs = IO.Path.Combine(GetAppPath(), "Logs")
+        IO.Directory.Move(Logs, Logs & "_")
+        Try
+            SetLog("ERROR => kein Log-Ordner")
+        Finally
+            IO.Directory.Move(Logs & "_", Logs)
+        End Try
     End Sub
 
     <Fact>

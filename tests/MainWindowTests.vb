@@ -29,6 +29,12 @@ Public Class MainWindowTests
                  Form.Show()
                  Form.txt_BlendDate.Visible = False
                  Form.txt_Gastname.Text = "Becker"
+                 ' A party size typed that the list does not have is refused with a message.
+                 Form.com_Anzahl.SelectedIndex = -1
+                 Form.com_Anzahl.Text = "777"
+                 Answer("OK")
+                 Form.cmd_Speichern.PerformClick()
+                 Assert.True(Form.Visible)
                  Form.com_Anzahl.Text = "4"
                  Form.txt_Tisch_ID.Text = "2"
                  Form.txt_Bemerkung.Text = "Geburtstag"
@@ -62,7 +68,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub DroppedDocumentIsStoredReadBackAndDeleted()
         Dim Booking = Book(#6/3/2031 7:00:00 PM#, 2, "")
-        Dim File = IO.Path.Combine(IO.Path.GetTempPath(), "Speisekarte.txt")
+        Dim File = IO.Path.Combine(IO.Path.GetTempPath(), "Speise'karte.txt")
         IO.File.WriteAllText(File, "Menü zum Fest")
         Dim Form As frm_Dokumente = Nothing
         Dim Copy As String = ""
@@ -78,13 +84,17 @@ Public Class MainWindowTests
                  Copy = Form.ReceiveDokument(Id)
              End Sub)
         Assert.Equal("Menü zum Fest", IO.File.ReadAllText(Copy))
-        ' The web interface hands out the same document by its link.
+        ' The web interface hands out the same document by its link, the name escaped in it.
+        Assert.Contains("<A HREF='Speise%27karte.txt?DID=" & Id & "' type='text/plain'><FONT FACE='Arial' SIZE=2>Speise&#39;karte.txt</FONT>", LoadDokuments(Booking.Termin_ID))
         Using Client As New Net.WebClient
-            Assert.StartsWith("Menü zum Fest", Text.Encoding.UTF8.GetString(Client.DownloadData("http://127.0.0.1:9090/web/Speisekarte.txt?DID=" & Id)))
+            Assert.StartsWith("Menü zum Fest", Text.Encoding.UTF8.GetString(Client.DownloadData("http://127.0.0.1:9090/web/Speise%27karte.txt?DID=" & Id)))
         End Using
         OnUi(Sub()
                  Form.cmd_Löschen.PerformClick()
                  Assert.Equal(0, Form.grid_Dokumente.Rows.Count)
+                 ' With no document left, Löschen and Anzeigen do nothing.
+                 Form.cmd_Löschen.PerformClick()
+                 Form.cmd_Anzeigen.PerformClick()
                  Form.Close()
              End Sub)
     End Sub
@@ -171,6 +181,17 @@ Public Class MainWindowTests
                  ' The info text under the seat bar has room for a line.
                  Assert.True(Table.Controls("InfoButton" & Table.Tag).Height >= 20)
                  Assert.Contains("2 ohne Platz", Main.lbl_ReservierungenGesamtPersonen.Text)
+                 Dim Seats = Main.tab_Räume.TabPages.Cast(Of TabPage).Sum(Function(T) New Raum(CLng(T.Tag)).Raum_MaxPersonen)
+                 Assert.StartsWith((Seats - 5) & " Plätze frei von " & Seats & " (5 reserviert", Main.lbl_ReservierungenGesamtPersonen.Text)
+                 ' A long info text gets a smaller font, so that it fits its table.
+                 Assert.True(AutoFontSize(120, 10, New String("W"c, 40), FontStyle.Regular, "Arial", 7, 12).Size < 10)
+             End Sub)
+        ' More guests than the room has seats mark the room overbooked.
+        Book(#12/6/2031 8:00:00 PM#, 20, "1", "Gesellschaft")
+        OnUi(Sub()
+                 Main.pick_Temin.Value = #12/6/2031 8:00:00 PM#
+                 Main.TischeUpdate(#12/6/2031 8:00:00 PM#, True)
+                 Assert.Equal("Raum Gastraum überbucht !", Main.lbl_Hinweis.Text)
              End Sub)
     End Sub
 

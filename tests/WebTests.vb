@@ -17,7 +17,13 @@ Public Class WebTests
     Public Sub PageShowsTheDayAllBookingsOrTheSearch()
         Book(#8/1/2031 7:00:00 PM#, 2, "1", "Vogel")
         Book(#8/2/2031 7:00:00 PM#, 2, "1", "Wolf")
+        Dim Guest As New Kunde(True)
+        Guest.Nachname = "O'Hara <b>"
+        Guest.Save()
         Dim Day = Page("index.htm?date=01.08.2031")
+        SendSQL("Delete from Kunden where Kunde_ID=" & Guest.Kunden_ID)
+        ' The guest list for the name field holds the names as text, quotes and marks escaped.
+        Assert.Contains("<option value='O&#39;Hara &lt;b&gt;, ", Day)
         Assert.Contains("Vogel", Day)
         Assert.DoesNotContain("Wolf", Day)
         Dim All = Page("index.htm?date=&Anzeigen=Alle")
@@ -32,13 +38,32 @@ Public Class WebTests
 
     <Fact>
     Public Sub BookingSavedFromThePageTakesTheWholeRoom()
-        Page("index.htm?date=03.08.2031&Name=Zimmer&Time=19:30&RaumID=1&RaumReserviert=1&AnlassID=1&Anzahl=2&Bemerkung=Web&LastCall=&Speichern=Speichern")
+        Page("index.htm?date=03.08.2031&Name=Zimmer&Time=19:30&RaumID=1&RaumReserviert=1&AnlassID=1&Anzahl=2&Bemerkung=Wein%26Brot%3D2&LastCall=&Speichern=Speichern")
         Dim Found As DataSet = Nothing
         OnUi(Sub() Found = Main.LoadTerminTabelle("Zimmer", 0, 0, Date.MinValue, 0, False, 0, False, False, False))
         Dim Row = Found.Tables(0).Rows(0)
         Assert.Equal(#8/3/2031 7:30:00 PM#, CDate(Row("Reservierdatum")))
         Assert.Equal("1,2,3", CStr(Row("Termin_Tisch_ID_Collection")))
         Assert.Equal(14, CInt(Row("Anz")))
+        ' An & or = typed into a field stays in it.
+        Assert.Equal("Wein&Brot=2", CStr(Row("TBemerkung")))
+    End Sub
+
+    <Fact>
+    Public Sub SecondWebServerThatCannotListenLogsTheError()
+        Dim Second As frm_Webserver = Nothing
+        OnUi(Sub()
+                 Second = New frm_Webserver
+                 Second.Show()
+             End Sub)
+        Threading.Thread.Sleep(1000)
+        OnUi(Sub()
+                 Dim Errors = Global.Reservierungsplan.My.MyProject.Forms.frm_Log.lis_LogJobError.Items.Cast(Of String)
+                 Assert.Contains(Errors, Function(L) L.Contains("ERROR Init webserver failed") And L.Contains("Prefix already in use"))
+                 Second.Close()
+             End Sub)
+        ' The first web server still answers.
+        Assert.Contains("Reservierungen", Page("index.htm"))
     End Sub
 
     <Fact>
