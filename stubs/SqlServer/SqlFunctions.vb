@@ -31,6 +31,8 @@ Public Module SqlFunctions
         If TypeOf Value Is Double OrElse TypeOf Value Is Long Then Return New Date(1900, 1, 1).AddDays(System.Convert.ToDouble(Value))
         Dim Result As Date
         If Date.TryParseExact(CStr(Value).Trim(), Formats, CultureInfo.InvariantCulture, DateTimeStyles.None, Result) Then Return Result
+        ' A time alone is that time on 1 January 1900, as SQL Server converts it.
+        If Date.TryParseExact(CStr(Value).Trim(), "H:mm:ss", CultureInfo.InvariantCulture, DateTimeStyles.NoCurrentDateDefault, Result) Then Return New Date(1900, 1, 1).Add(Result.TimeOfDay)
         Return Nothing
     End Function
 
