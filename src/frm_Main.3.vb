@@ -233,8 +233,10 @@ Partial Public Class frm_Main
 
         Exit Sub
 ERR_HANDLER:
-        SetLog("ERROR => " & Err.Description)
-        MsgBox("Fehler beim Start => " & Err.Description, MsgBoxStyle.Critical)
+        ' SetLog clears Err when it returns, so the text is taken first.
+        Dim StartError As String = Err.Description
+        SetLog("ERROR => " & StartError)
+        MsgBox("Fehler beim Start => " & StartError, MsgBoxStyle.Critical)
         End
     End Sub
 

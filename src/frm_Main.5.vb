@@ -34,8 +34,10 @@ Partial Public Class frm_Main
         Exit Function
 ErrorHandler:
         File?.Close()
-        SetLog("ERROR => Update Error " & Err.Description)
-        If NoMessage = False Then MsgBox("Fehler beim Update => " & Err.Description, MsgBoxStyle.Critical, "Update")
+        ' SetLog clears Err when it returns, so the text is taken first.
+        Dim UpdateError As String = Err.Description
+        SetLog("ERROR => Update Error " & UpdateError)
+        If NoMessage = False Then MsgBox("Fehler beim Update => " & UpdateError, MsgBoxStyle.Critical, "Update")
     End Function
     Private Sub UpdatecheckToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles UpdatecheckToolStripMenuItem.Click
         CheckForUpdate()
