@@ -444,8 +444,8 @@ Public Class frm_Webserver
             UpdateListBox("ERROR Init webserver failed => " & ex.ToString)
 
             Dim netsh As String = "netsh Http add urlacl url=http://*:" & Port & "/" & basePath & "/ user=%computername%\%username%"
+            ' UpdateListBox colours the main window's label for these ERROR lines, on its own thread.
             UpdateListBox("ERROR Init webserver failed set => " & netsh)
-            BeginInvoke(Sub() frm_Main.lbl_Webserver.BackColor = Color.OrangeRed)
             ' the listener was closed, so just exit.
             Return
         End Try

@@ -304,7 +304,7 @@ Module mod_Main
         Dim ZweiTischID As String
 
         ' Spaces and leading or trailing commas are dropped, and an empty list has no seats.
-        ZweiTischID = Trim(NurZahlenListe(mCollection)).Trim(","c, " "c)
+        ZweiTischID = NurZahlenListe(mCollection).Trim(","c, " "c)
         If ZweiTischID = "" Then Return 0
 
         Dim mSQL As String
