@@ -8,7 +8,7 @@ Partial Public NotInheritable Class SplashScreen1
         Else
             ApplicationTitle.Text = System.IO.Path.GetFileNameWithoutExtension(My.Application.Info.AssemblyName)
         End If
-        Version.Text = "V1.9"
+        Version.Text = ProgramVersion
         Copyright.Text = My.Application.Info.Copyright
         ' The 3000 ms interval counts from here, closing the screen three seconds after loading.
         tim_Start.Enabled = True

@@ -16,7 +16,7 @@ Partial Public Class frm_Main
         Dim Version As Integer = File.ReadLine()
         Dim DownloadURL As String = File.ReadLine()
         File.Close()
-        Dim AppVersion As Integer = CInt(Replace(Replace("V1.9", "V", ""), ".", ""))
+        Dim AppVersion As Integer = CInt(Replace(Replace(ProgramVersion, "V", ""), ".", ""))
         If AppVersion < Version Then
             If NoMessage = True Then Return True
             If fs.FileExists(GetAppPath() & "\tmpinstall\Setup_ReservierungsplanUpdate.exe") Then fs.DeleteFile(GetAppPath() & "\tmpinstall\Setup_ReservierungsplanUpdate.exe", True)

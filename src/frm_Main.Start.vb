@@ -176,7 +176,7 @@ Partial Public Class frm_Main
         mySettings = New Settings
         LoadSettings()
 
-        Me.Text = "Reservierungsplan V1.9 - " & Terminal_Name
+        Me.Text = "Reservierungsplan " & ProgramVersion & " - " & Terminal_Name
         If CheckUpdate Then
             tim_CheckUpdate.Enabled = True
             If CheckForUpdate(True) Then
