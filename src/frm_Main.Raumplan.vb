@@ -12,8 +12,7 @@ Partial Public Class frm_Main
         End If
 
 
-        Dim Btn As Button, Max_Personen As Long, mRaum As Raum
-        Dim Tisch As Long
+        Dim Btn As Button, mRaum As Raum
 
 
         Btn = CType(sender, Button)
@@ -22,7 +21,7 @@ Partial Public Class frm_Main
         mRaum = New Raum(sender.Tag, "")
 
         'Alle freien Tische und Personenanzahl an Neuer Termin Formular übergeben
-        Dim TischCollection As Collection, MaxPerson As Long
+        Dim TischCollection As Collection
 
         TischCollection = mRaum.Raum_GetTische(sender.tag)
 
@@ -61,16 +60,11 @@ Partial Public Class frm_Main
 
     Public Sub TischeInit()
 
-        Dim mTab As TabPage, mRot As Byte, comm As SqlClient.SqlCommand, mTischID As String, mPersonenCount As String, mgesamtPersonenReserviert As Long, mgesamtPersonen As Long
-        Dim Rst As SqlClient.SqlDataReader
+        Dim mTab As TabPage, mPersonenCount As String, mgesamtPersonen As Long
 
         Dim Größe As Drawing.Font, Bold As Drawing.Font, InfoFont As Drawing.Font
 
         'Restaurant Raum kopieren und Tische einsetzen
-        Dim mx As Integer, my As Integer
-        Dim mHeigth As Integer
-        Dim mWidht As Integer
-
         Cursor.Current = Cursors.WaitCursor
 
         SetLog("Init tables")
@@ -356,13 +350,7 @@ Partial Public Class frm_Main
         ' Updates are skipped while StartInit is set.
         If StartInit = True Then Exit Sub
 
-        Dim mTab As TabPage, mRot As Long, comm As SqlClient.SqlCommand, mTischID As Long, mPersonenCount As String, mgesamtPersonenReserviert As Long, mgesamtPersonen As Long
-        Dim Rst As SqlClient.SqlDataReader, mOrt As String, mPersonen As Integer, mBestuhlung As String, mx As Integer, my As Integer, mUhrzeit As String
-        Dim Größe As Drawing.Font, Bold As Drawing.Font
-
-        Dim iLeft As Integer, iTop As Integer, line As String, mPersonenAnzahl As String
-        Dim mCounter As Long, mMaxCount As Long, mText As String, msql As String
-        Dim mOrdner As String
+        Dim mTab As TabPage, mRot As Long, mPersonenCount As String, mgesamtPersonenReserviert As Long, mgesamtPersonen As Long
 
         Dim mFrei As Long, mMaxFrei As Long, mMaxPersonen As Long
         Dim ohneplatz As Long
@@ -584,7 +572,7 @@ Partial Public Class frm_Main
 
         If StartInit = True Then Exit Sub
 
-        Dim msql As String, mDatum As String
+        Dim mDatum As String
 
 
         SetLog("Refresh tables")

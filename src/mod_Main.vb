@@ -300,7 +300,6 @@ Module mod_Main
 
     Public Function GetTischMaxPersonenFromCollection(mCollection As String) As Long
         Dim rs As New ADODB.Recordset
-        Dim ZweiTische As String
         Dim ZweiTischID As String
 
         ' Spaces and leading or trailing commas are dropped, and an empty list has no seats.
@@ -350,7 +349,6 @@ Module mod_Main
 
     Public Function GetAllTischeFromRaumCollection(mRaumID As String) As String
         Dim rs As New ADODB.Recordset
-        Dim I As Long
         Dim mSQL As String
 
         mSQL = "Select dbo.GROUP_CONCAT(distinct Tisch_ID) As Tisch_ID_Collection From dbo.RaumTischView Where Raum_ID=" & NurZahlenListe(mRaumID)
@@ -544,7 +542,6 @@ Fehler:
 
     Public Function UpdateSQLSkripts(strPath As String, Optional ByVal sKrit As String = "*.*", Optional ByVal bRecursive As Boolean = True) As List(Of String)
 
-        Dim I As Long
         Dim FileList As New List(Of String)
 
         'Strip trailing backslashes
@@ -797,8 +794,6 @@ Fehler:
         Dim ColumnsVisibleCount As Long
         Dim I As Integer
 
-        Dim CSVWriteLine
-
         For rowIndex As Integer = 0 To grid_Tmp.Rows.Count - 1
             ColumnsVisibleCount = 0
             Dim values(grid_Tmp.Columns.Count - 1) As String
@@ -887,7 +882,6 @@ Fehler:
     End Sub
 
     Public Sub SetTischColour(mTischCollection As String)
-        Dim mTab As TabPage
 
         For Each ctl As Control In frm_Main.tab_Räume.SelectedTab.Controls
             If InStr(1, ctl.Name, "Tisch", vbTextCompare) > 0 Then
