@@ -156,7 +156,7 @@ ErrorHandler:
             TischeUpdate(CDate(Datum), False)
 
             If IsNothing(grid_Termine.CurrentRow) = True Then
-                LoadTerminTabelle("", CLng(0), 0, pick_Temin.Value, 0, False, CLng(tab_Räume.TabPages.Item(sender.selectedindex).Tag), False, False, False)
+                LoadTerminTabelle("", 0, 0, pick_Temin.Value, 0, False, CLng(tab_Räume.TabPages.Item(sender.selectedindex).Tag), False, False, False)
             Else
                 LoadTerminTabelle("", CLng(grid_Termine.CurrentRow.Cells("Termin_ID").Value), 0, pick_Temin.Value, 0, False, CLng(tab_Räume.TabPages.Item(sender.selectedindex).Tag), False, False, False)
 
@@ -219,7 +219,7 @@ ErrorHandler:
             ProRaumToolStripMenuItem.Checked = False
             SaveINISetting("Reservierungsplan", "TermineProRaumInTabelle", "0")
         End If
-        LoadTerminTabelle("", CLng(0), 0, Now, 0, False, CLng(tab_Räume.SelectedTab.Tag), False, False, False)
+        LoadTerminTabelle("", 0, 0, Now, 0, False, CLng(tab_Räume.SelectedTab.Tag), False, False, False)
     End Sub
     Protected Sub PrintDocument1_PrintPage(sender As Object, e As PrintPageEventArgs)
 
@@ -320,12 +320,11 @@ ErrorHandler:
     End Sub
 
     Private Sub Cmd_ReservierungAlle_Click(sender As Object, e As EventArgs) Handles cmd_ReservierungAlle.Click
-        LoadTerminTabelle("", CLng(0), 0, Now, 0, True, 0, False, False, True)
+        LoadTerminTabelle("", 0, 0, Now, 0, True, 0, False, False, True)
     End Sub
 
     Private Sub Cmd_NeueReservierung_Click(sender As Object, e As EventArgs) Handles cmd_NeueReservierung.Click
         If TerminFormIsOpen() = True Then Exit Sub
-        Dim B As Button = CType(sender, Button)
         Dim R = New Raum(CLng(sender.Tag), "")
         Dim Tische = R.Raum_GetTische(CLng(sender.tag))
         Dim F = New frm_NeuerTermin
@@ -454,7 +453,7 @@ ErrorHandler:
             SaveINISetting("Reservierungsplan", "TermineKleineTabelle", "0")
             TermineKleineTabelle = "0"
         End If
-        LoadTerminTabelle("", CLng(0), 0, Now, 0, False, CLng(tab_Räume.SelectedTab.Tag), False, False, False)
+        LoadTerminTabelle("", 0, 0, Now, 0, False, CLng(tab_Räume.SelectedTab.Tag), False, False, False)
     End Sub
 
     Private Sub cmd_TimeHourUp_Click(sender As Object, e As EventArgs) Handles cmd_TimeHourUp.Click
@@ -500,7 +499,7 @@ ErrorHandler:
 
     Private Sub EinstellungenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EinstellungenToolStripMenuItem.Click
         If frm_Einstellungen.ShowDialog() = DialogResult.OK Then
-            LoadTerminTabelle("", CLng(0), 0, pick_Temin.Value, 0, False, CLng(tab_Räume.SelectedTab.Tag), False, False, False)
+            LoadTerminTabelle("", 0, 0, pick_Temin.Value, 0, False, CLng(tab_Räume.SelectedTab.Tag), False, False, False)
         End If
     End Sub
 

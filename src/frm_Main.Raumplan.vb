@@ -12,10 +12,7 @@ Partial Public Class frm_Main
         End If
 
 
-        Dim Btn As Button, mRaum As Raum
-
-
-        Btn = CType(sender, Button)
+        Dim mRaum As Raum
 
 
         mRaum = New Raum(sender.Tag, "")
@@ -283,10 +280,6 @@ Partial Public Class frm_Main
 
     Private Sub RaumübersichtClick(sender As Object, e As EventArgs)
 
-        Dim mProgressbar As XpProgressBar
-
-        mProgressbar = CType(sender, XpProgressBar)
-
         SelectTab(sender.tag)
 
     End Sub
@@ -331,9 +324,7 @@ Partial Public Class frm_Main
 
     Private Sub PersonenCompleteClick(sender As Object, e As EventArgs)
 
-        Dim Btn As Button, Max_Personen As Long, mRaum As Tische
-
-        Btn = CType(sender, Button)
+        Dim Max_Personen As Long, mRaum As Tische
 
         mRaum = New Tische(sender.Tag, "")
         Max_Personen = mRaum.Tisch_MaxPersonen
@@ -413,7 +404,7 @@ Partial Public Class frm_Main
                                 ' skips the division.
                                 mRot = (100 * mgesamtPersonenReserviert) / mgesamtPersonen
                                 If mRot > 100 Then
-                                    lbl_Hinweis.Text = "Tisch " & CStr(mTisch.Tisch_Nummer) & " überbucht !"
+                                    lbl_Hinweis.Text = "Tisch " & mTisch.Tisch_Nummer & " überbucht !"
                                 End If
                             Else
                                 mRot = 0
@@ -468,7 +459,7 @@ Partial Public Class frm_Main
             ' negative, that is when more persons are booked than the room has seats.
             mRot = If(mMaxPersonen = 0, 0, 100 * (mMaxPersonen - mgesamtPersonenReserviert) / mMaxPersonen)
             If mRot > 100 Then
-                lbl_Hinweis.Text = "Raum " & CStr(mRaum.Raum_Bezeichnung) & " überbucht !"
+                lbl_Hinweis.Text = "Raum " & mRaum.Raum_Bezeichnung & " überbucht !"
             End If
 
 

@@ -411,8 +411,7 @@ ERR_HANDLER:
     End Sub
 
     ''' <summary>
-    ''' The sender must be a Button whose Tag holds the room key; any other sender fails at the
-    ''' CType.
+    ''' The sender is the room's button, whose Tag holds the room key.
     ''' </summary>
     Private Sub ReservierungOhneTisch(sender As Object, e As EventArgs)
         Dim mList As Collection
@@ -423,7 +422,6 @@ ERR_HANDLER:
             Exit Sub
         End If
 
-        Dim mButton As Button = CType(sender, Button)
         mRaum = New Raum(sender.Tag, "")
         mList = mRaum.Raum_GetTische(sender.tag)
 

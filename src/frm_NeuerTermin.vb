@@ -367,12 +367,12 @@ Public Class frm_NeuerTermin
         oTermin.Termin_Anlass_ID = CLng("0" & com_Anlass.SelectedItem.key)
         oTermin.Termin_Anzahl_Personen = CLng(com_Anzahl.SelectedItem.key)
         oTermin.Termin_Kunde_ID = Kunde_ID
-        oTermin.Termin_Angelegt_von_Terminal_ID = CLng(Me.Terminal_ID)
-        oTermin.Termin_Angelegt_von_ID = CLng(Me.Mitarbeiter_ID)
+        oTermin.Termin_Angelegt_von_Terminal_ID = Me.Terminal_ID
+        oTermin.Termin_Angelegt_von_ID = Me.Mitarbeiter_ID
         oTermin.Termin_Telefonnummer = Me.txt_Telefonnummer.Text
         oTermin.Termin_Tischcollection = Me.txt_Tisch_ID.Text
         oTermin.Termin_Bemerkung = Me.txt_Bemerkung.Text
-        oTermin.Termin_Wahrgenommen = CBool(Me.ch_Termin_Wahrgenommen.Checked)
+        oTermin.Termin_Wahrgenommen = Me.ch_Termin_Wahrgenommen.Checked
         oTermin.Termin_Raumreservierung = Me.Termin_Raumreservierung
 
         ' A free name is stored only when no customer is linked.
@@ -512,7 +512,7 @@ Public Class frm_NeuerTermin
     Private Sub Pick_Temin_ValueChanged(sender As Object, e As EventArgs) Handles pick_Temin.ValueChanged
         Me.FormOpener.cal_Month.SelectDate(CDate(Format(DateValue(pick_Temin.Value), "dd.MM.yyyy")))
         ' Seconds are dropped when syncing the main picker: 14:05:37 becomes 14:05:00.
-        FormOpener.pick_Temin.Value = CDate(CStr(Format(DateValue(pick_Temin.Value), "dd.MM.yyyy") & " " & Strings.Right("0" & CStr(Hour(pick_Temin.Value)), 2) & ":" & (Strings.Right("0" & CStr(Minute(pick_Temin.Value)), 2)) & ":00"))
+        FormOpener.pick_Temin.Value = CDate(Format(DateValue(pick_Temin.Value), "dd.MM.yyyy") & " " & Strings.Right("0" & Hour(pick_Temin.Value), 2) & ":" & (Strings.Right("0" & Minute(pick_Temin.Value), 2)) & ":00")
 
     End Sub
 

@@ -161,13 +161,11 @@ Public Class frm_Webserver
                         Dim ds As New DataSet
                         Dim dRow As DataRow
                         Dim data() As Byte
-                        Dim binary As String
                         Dim length As Long
                         conn.Open()
                         da.Fill(ds, "Dokumente")
                         conn.Close()
                         dRow = ds.Tables("Dokumente").Rows(0)
-                        binary = CType(dRow.Item("Dokument_Name"), String)
                         data = dRow.Item("Dokument")
                         length = data.Length
                         Dim stream As System.IO.Stream
