@@ -3,7 +3,7 @@ Public Class Raum
     Dim mRaum_ID As Long
     Dim mRaum_MaxPersonen As Long
     Dim mRaum_Bezeichnung As String
-    Dim mRaum_PersonenGesamtSum As String
+    Dim mRaum_FreiePlätze As String
     Dim mRaumIcon As Integer
 
 
@@ -64,7 +64,7 @@ Public Class Raum
     ''' </summary>
     ''' <param name="mDateRange"></param>
     ''' <returns></returns>
-    Default Public ReadOnly Property Raum_PersonenGesamtSum(mDateRange As Date, Optional mReservierungsZeitfenster As Long = 0) As Long
+    Default Public ReadOnly Property Raum_FreiePlätze(mDateRange As Date, Optional mReservierungsZeitfenster As Long = 0) As Long
         Get
             If KeineRaumberechnungSumme = 1 Then Return 0
             Dim mRS As New ADODB.Recordset
@@ -81,11 +81,11 @@ Public Class Raum
                 sSQL = "SELECT sum(Termin_Anzahl_Personen) as Raum_PersonenGesamtSum FROM TermineViewFast WHERE  Termin_VonDatumUhrzeit>='" & DateAdd("d", -7, Now()) & "' and datediff(n,Termin_VonDatumUhrzeit,'" & Format(mDateRange, "dd.MM.yyyy HH:mm:ss") & "')<=Termin_Dauer and datediff(n,Termin_VonDatumUhrzeit,'" & Format(mDateRange, "dd.MM.yyyy HH:mm:ss") & "')>=0-" & mReservierungsZeitfenster & " and ',' + Termin_Raum_ID_Collection + ',' like '%," & mRaum_ID & ",%'"
             End If
             mRS = ReceiveSQL(sSQL)
-            mRaum_PersonenGesamtSum = CLng("0" & mRS.Fields("Raum_PersonenGesamtSum").Value)
-            mRaum_PersonenGesamtSum = mRaum_MaxPersonen - mRaum_PersonenGesamtSum
+            mRaum_FreiePlätze = CLng("0" & mRS.Fields("Raum_PersonenGesamtSum").Value)
+            mRaum_FreiePlätze = mRaum_MaxPersonen - mRaum_FreiePlätze
             mRS.Close()
             mRS = Nothing
-            Return mRaum_PersonenGesamtSum
+            Return mRaum_FreiePlätze
         End Get
     End Property
 

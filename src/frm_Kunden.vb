@@ -37,35 +37,35 @@ Public Class frm_Kunden
     Private Sub cmd_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_OK.Click
         If AlsMitarbeiter = 1 Then
             'Kennwort prüfen
-            Dim GUCheck As New ADODB.Recordset
-            GUCheck = ReceiveSQL("Select Kunde_Kennwort from KundenView where Kunde_Kennwort='" & Replace(txt_Kennwort.Text, "'", "''") & "' and Kunde_ID<>" & Kunde_ID)
-            If Not GUCheck.EOF Then
-                GUCheck.Close()
+            Dim KennwortCheck As New ADODB.Recordset
+            KennwortCheck = ReceiveSQL("Select Kunde_Kennwort from KundenView where Kunde_Kennwort='" & Replace(txt_Kennwort.Text, "'", "''") & "' and Kunde_ID<>" & Kunde_ID)
+            If Not KennwortCheck.EOF Then
+                KennwortCheck.Close()
                 MsgBox("Diese Kennwort kann nicht verwendet werden !", MsgBoxStyle.Information)
                 Exit Sub
 
             End If
-            GUCheck.Close()
+            KennwortCheck.Close()
         End If
 
-        Dim xx As New Kunde(False)
-        xx.LoadKundeWithID(Kunde_ID)
-        xx.Nachname = txt_Nachname.Text
-        xx.Vorname = txt_Vorname.Text
-        xx.Telefon = txt_Telefon.Text
-        xx.Mail = txt_Mail.Text
-        xx.Fax = txt_Fax.Text
-        xx.Handy = txt_Handy.Text
-        xx.Strasse = txt_Strasse.Text
-        xx.Wohnort = txt_Wohnort.Text
-        xx.PLZ = txt_PLZ.Text
-        xx.Bemerkung = txt_Bemerkung.Text
-        xx.Notiz = txt_Notiz.Text
-        xx.AlsMitarbeiter = AlsMitarbeiter
-        xx.KundeDeaktiviert = Math.Abs(CInt(ch_KundeDeaktiviert.Checked))
-        xx.KundeIstAdministrator = Math.Abs(CInt(ch_IstAdministrator.Checked))
-        xx.Kennwort = txt_Kennwort.Text
-        xx.Save()
+        Dim mKunde As New Kunde(False)
+        mKunde.LoadKundeWithID(Kunde_ID)
+        mKunde.Nachname = txt_Nachname.Text
+        mKunde.Vorname = txt_Vorname.Text
+        mKunde.Telefon = txt_Telefon.Text
+        mKunde.Mail = txt_Mail.Text
+        mKunde.Fax = txt_Fax.Text
+        mKunde.Handy = txt_Handy.Text
+        mKunde.Strasse = txt_Strasse.Text
+        mKunde.Wohnort = txt_Wohnort.Text
+        mKunde.PLZ = txt_PLZ.Text
+        mKunde.Bemerkung = txt_Bemerkung.Text
+        mKunde.Notiz = txt_Notiz.Text
+        mKunde.AlsMitarbeiter = AlsMitarbeiter
+        mKunde.KundeDeaktiviert = Math.Abs(CInt(ch_KundeDeaktiviert.Checked))
+        mKunde.KundeIstAdministrator = Math.Abs(CInt(ch_IstAdministrator.Checked))
+        mKunde.Kennwort = txt_Kennwort.Text
+        mKunde.Save()
         cmd_Neu.Enabled = True
         If IsNothing(FormOpener) Then Exit Sub
         FormOpener.KundenTabelle(FormOpener.ts_SucheText.Text)
@@ -88,21 +88,21 @@ Public Class frm_Kunden
         ch_IstAdministrator.Checked = False
         txt_Kennwort.Text = ""
 
-        Dim xx As New Kunde(True)
-        xx.Nachname = txt_Nachname.Text
-        xx.Vorname = txt_Vorname.Text
-        xx.Telefon = txt_Telefon.Text
-        xx.Mail = txt_Mail.Text
-        xx.Fax = txt_Fax.Text
-        xx.Handy = txt_Handy.Text
-        xx.Strasse = txt_Strasse.Text
-        xx.Wohnort = txt_Wohnort.Text
-        xx.PLZ = txt_PLZ.Text
-        xx.KundeDeaktiviert = 0
-        xx.KundeIstAdministrator = 0
-        xx.Kennwort = ""
-        Kunde_GUID = xx.Kunde_Guid
-        Kunde_ID = xx.Kunden_ID
+        Dim mKunde As New Kunde(True)
+        mKunde.Nachname = txt_Nachname.Text
+        mKunde.Vorname = txt_Vorname.Text
+        mKunde.Telefon = txt_Telefon.Text
+        mKunde.Mail = txt_Mail.Text
+        mKunde.Fax = txt_Fax.Text
+        mKunde.Handy = txt_Handy.Text
+        mKunde.Strasse = txt_Strasse.Text
+        mKunde.Wohnort = txt_Wohnort.Text
+        mKunde.PLZ = txt_PLZ.Text
+        mKunde.KundeDeaktiviert = 0
+        mKunde.KundeIstAdministrator = 0
+        mKunde.Kennwort = ""
+        Kunde_GUID = mKunde.Kunde_Guid
+        Kunde_ID = mKunde.Kunden_ID
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_Neu.Click
@@ -113,23 +113,23 @@ Public Class frm_Kunden
     Private Sub ShowKunde(ByVal mID As Long)
         If Not IsNumeric(mID) Then Exit Sub
         If mID = 0 Then Exit Sub
-        Dim xx As New Kunde(False)
-        xx.LoadKundeWithID(mID)
-        txt_Nachname.Text = xx.Nachname
-        txt_Vorname.Text = xx.Vorname
-        txt_Telefon.Text = xx.Telefon
-        txt_Mail.Text = xx.Mail
-        txt_Fax.Text = xx.Fax
-        txt_Handy.Text = xx.Handy
-        txt_Strasse.Text = xx.Strasse
-        txt_Wohnort.Text = xx.Wohnort
-        txt_PLZ.Text = xx.PLZ
-        txt_Bemerkung.Text = xx.Bemerkung
-        txt_Notiz.Text = xx.Notiz
-        lbl_AngelegtAm.Text = xx.Kunde_Angelegt_Am
-        ch_KundeDeaktiviert.Checked = xx.KundeDeaktiviert
-        ch_IstAdministrator.Checked = xx.KundeIstAdministrator
-        txt_Kennwort.Text = xx.Kennwort
+        Dim mKunde As New Kunde(False)
+        mKunde.LoadKundeWithID(mID)
+        txt_Nachname.Text = mKunde.Nachname
+        txt_Vorname.Text = mKunde.Vorname
+        txt_Telefon.Text = mKunde.Telefon
+        txt_Mail.Text = mKunde.Mail
+        txt_Fax.Text = mKunde.Fax
+        txt_Handy.Text = mKunde.Handy
+        txt_Strasse.Text = mKunde.Strasse
+        txt_Wohnort.Text = mKunde.Wohnort
+        txt_PLZ.Text = mKunde.PLZ
+        txt_Bemerkung.Text = mKunde.Bemerkung
+        txt_Notiz.Text = mKunde.Notiz
+        lbl_AngelegtAm.Text = mKunde.Kunde_Angelegt_Am
+        ch_KundeDeaktiviert.Checked = mKunde.KundeDeaktiviert
+        ch_IstAdministrator.Checked = mKunde.KundeIstAdministrator
+        txt_Kennwort.Text = mKunde.Kennwort
         Kunde_ID = mID
     End Sub
 

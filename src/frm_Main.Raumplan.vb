@@ -324,14 +324,14 @@ Partial Public Class frm_Main
 
     Private Sub PersonenCompleteClick(sender As Object, e As EventArgs)
 
-        Dim Max_Personen As Long, mRaum As Tische
+        Dim Max_Personen As Long, mTisch As Tische
 
-        mRaum = New Tische(sender.Tag, "")
-        Max_Personen = mRaum.Tisch_MaxPersonen
+        mTisch = New Tische(sender.Tag, "")
+        Max_Personen = mTisch.Tisch_MaxPersonen
 
-        SendTischRaumToTermin(mRaum.Tisch_ID, mRaum.Raum_ID, Max_Personen, False)
+        SendTischRaumToTermin(mTisch.Tisch_ID, mTisch.Raum_ID, Max_Personen, False)
 
-        mRaum = Nothing
+        mTisch = Nothing
 
     End Sub
 
@@ -343,7 +343,7 @@ Partial Public Class frm_Main
 
         Dim mTab As TabPage, mRot As Long, mPersonenCount As String, mgesamtPersonenReserviert As Long, mgesamtPersonen As Long
 
-        Dim mFrei As Long, mMaxFrei As Long, mMaxPersonen As Long
+        Dim mPlätzeGesamt As Long, mPlätzeFrei As Long, mMaxPersonen As Long
         Dim ohneplatz As Long
 
 
@@ -428,15 +428,15 @@ Partial Public Class frm_Main
 
             'Übersichtsliste
 
-            Dim progressBarCollection As Array, bar As XpProgressBar
+            Dim mKalenderDaten As Array, bar As XpProgressBar
             Dim mRaum As New Raum(tab_Räume.TabPages(i).Tag, "")
 
             ' The window runs from today to 365 days ahead, regardless of mDatum.
-            progressBarCollection = mRaum.Raum_PersonenGesamtTermineListe(DateValue(Now), DateValue(DateAdd("d", 365, Now)), 0)
+            mKalenderDaten = mRaum.Raum_PersonenGesamtTermineListe(DateValue(Now), DateValue(DateAdd("d", 365, Now)), 0)
 
 
             ' The returned Array must really be a DateItem array, or the cast throws.
-            cal_Month.AddDateInfo(CType(progressBarCollection, Pabo.Calendar.DateItem()))
+            cal_Month.AddDateInfo(CType(mKalenderDaten, Pabo.Calendar.DateItem()))
 
             mMaxPersonen = mRaum.Raum_MaxPersonen
 
@@ -454,19 +454,17 @@ Partial Public Class frm_Main
             ' use mDatum and ReservierungsZeitfenster.
             mgesamtPersonenReserviert = mRaum(pick_Temin.Value, mZeitfenster)
 
-            ' The room's default property gives its free seats, so mRot is the reserved share in
-            ' percent. With 40 seats and 10 free it is 75, and it exceeds 100 when the free count is
-            ' negative, that is when more persons are booked than the room has seats.
+            ' The room's default property, Raum_FreiePlätze, gives its free seats, so mRot is the
+            ' reserved share in percent. With 40 seats and 10 free it is 75, and it exceeds 100 when
+            ' the free count is negative, that is when more persons are booked than the room has seats.
             mRot = If(mMaxPersonen = 0, 0, 100 * (mMaxPersonen - mgesamtPersonenReserviert) / mMaxPersonen)
             If mRot > 100 Then
                 lbl_Hinweis.Text = "Raum " & mRaum.Raum_Bezeichnung & " überbucht !"
             End If
 
 
-            ' mFrei sums room capacities and mMaxFrei sums the rooms' free seats. The status label
-            ' and the Ohne Platz bar below read them in that sense.
-            mFrei += mMaxPersonen
-            mMaxFrei += mgesamtPersonenReserviert
+            mPlätzeGesamt += mMaxPersonen
+            mPlätzeFrei += mgesamtPersonenReserviert
 
             ' Every control in the overview panel is cast to XpProgressBar, so only bars from
             ' TischeInit may live there. The Ohne Platz bar, with Tag 0, comes first, so a room
@@ -493,13 +491,13 @@ Partial Public Class frm_Main
 
         Next
 
-        lbl_ReservierungenGesamtPersonen.Text = mMaxFrei & " Plätze frei von " & mFrei & " (" & mFrei - mMaxFrei & " reserviert, " & ohneplatz & " ohne Platz)"
+        lbl_ReservierungenGesamtPersonen.Text = mPlätzeFrei & " Plätze frei von " & mPlätzeGesamt & " (" & mPlätzeGesamt - mPlätzeFrei & " reserviert, " & ohneplatz & " ohne Platz)"
 
         Dim pbOhnePlatz As XpProgressBar
         ' This bar exists only after TischeInit has run with at least one tab.
         pbOhnePlatz = CType(tbl_Raumübersicht.Controls("ProgressbarOhnePlatz"), XpProgressBar)
-        pbOhnePlatz.Text = "Ohne Platz " & ohneplatz & " / " & mMaxFrei
-        pbOhnePlatz.PositionMax = mMaxFrei
+        pbOhnePlatz.Text = "Ohne Platz " & ohneplatz & " / " & mPlätzeFrei
+        pbOhnePlatz.PositionMax = mPlätzeFrei
         pbOhnePlatz.Position = ohneplatz
 
         Cursor.Current = Cursors.Default 'Zeiger auf Standart setzen
@@ -598,7 +596,7 @@ Partial Public Class frm_Main
 
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles cmd_Heute.Click
+    Private Sub cmd_Heute_Click(sender As Object, e As EventArgs) Handles cmd_Heute.Click
 
         ' The string is converted to a Date with the current culture, setting today at 16:00.
         pick_Temin.Value = Format(DateValue(Now), "dd.MM.yyyy") & " 16:00:00"

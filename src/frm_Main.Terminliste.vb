@@ -31,9 +31,9 @@ Partial Public Class frm_Main
         '
         mLike = Trim(mLike)
 '
-        Dim bMapcon As System.Data.OleDb.OleDbConnection
-        bMapcon = New System.Data.OleDb.OleDbConnection
-        bMapcon.ConnectionString = ConnectStringADO
+        Dim mConnection As System.Data.OleDb.OleDbConnection
+        mConnection = New System.Data.OleDb.OleDbConnection
+        mConnection.ConnectionString = ConnectStringADO
 '
         Dim eZeit As Double
         ' Keeps retrying Open for up to 10 seconds, with a short pause between tries. After that the
@@ -47,7 +47,7 @@ Partial Public Class frm_Main
                 Throw New Exception(OpenError)
             End If
             Err.Clear()
-            bMapcon.Open()
+            mConnection.Open()
             If Err.Number = 0 Then Exit Do
             Threading.Thread.Sleep(500)
         Loop
@@ -136,7 +136,7 @@ Partial Public Class frm_Main
         '
         Zeit2 = DateAndTime.Timer
         '
-        da.SelectCommand = New OleDb.OleDbCommand(mySQL, bMapcon)
+        da.SelectCommand = New OleDb.OleDbCommand(mySQL, mConnection)
         If mLike <> "" Then
             Dim iPar As Integer
             For iPar = 1 To 14
@@ -146,7 +146,7 @@ Partial Public Class frm_Main
         ' The table is named by the full SQL text. mySQL must not change before the grid looks the
         ' table up by that same string.
         ' Closed again before Fill, which then opens and closes it itself, also when the query fails.
-        bMapcon.Close()
+        mConnection.Close()
         da.Fill(ds, mySQL)
         '
         '
@@ -184,8 +184,8 @@ Partial Public Class frm_Main
         lbl_Reservierungsanzahl.Text = CStr(grid_Termine.RowCount) & " aktuelle Liste"
         ' The connection can be closed once Fill is done. The grid and the caller still hold the
         ' DataSet, so clearing ds only drops the local reference.
-        bMapcon.Close()
-        bMapcon = Nothing
+        mConnection.Close()
+        mConnection = Nothing
         da = Nothing
         ds = Nothing
         '

@@ -189,8 +189,8 @@ Public Class frm_Webserver
                     response.AddHeader("Pragma", "no-cache")
                     response.StatusCode = 200
                     'For ASCII / Western European files use
-                    Dim AsciiEns = Encoding.Default
-                    response.ContentEncoding = AsciiEns
+                    Dim TextEncoding = Encoding.Default
+                    response.ContentEncoding = TextEncoding
                     response.ContentType = GetContentType(extension)
 
                     Dim buffer As String = System.IO.File.ReadAllText(filepath)
@@ -303,26 +303,26 @@ Public Class frm_Webserver
                             End If
                             mmGanttTerminTabelle = frm_Main.LoadTerminTabelle(mmSuche, 0, 0, DateValue(mmDate), 0, True, 0, True, True, False)
                             Dim dRow As DataRow
-                            Dim mmRaum2 As String
+                            Dim mmRaumTisch As String
                             Dim mmOldRaum As String
-                            Dim mggg As String
+                            Dim mGanttDaten As String
                             Dim mmTermineHead As String
                             mT = ""
 
                             For Each dRow In mmGanttTerminTabelle.Tables(0).Rows
-                                mmRaum2 = dRow("Raum") & " / " & dRow("Tisch")
-                                If mmRaum2 = " / " Then mmRaum2 = "Ohne Platz"
-                                If mmRaum2 <> mmOldRaum Then
-                                    mmOldRaum = mmRaum2
+                                mmRaumTisch = dRow("Raum") & " / " & dRow("Tisch")
+                                If mmRaumTisch = " / " Then mmRaumTisch = "Ohne Platz"
+                                If mmRaumTisch <> mmOldRaum Then
+                                    mmOldRaum = mmRaumTisch
                                     If mT <> "" Then
-                                        mggg = mggg & mT & "]},"
+                                        mGanttDaten = mGanttDaten & mT & "]},"
                                     Else
-                                        mggg = mggg & mT
+                                        mGanttDaten = mGanttDaten & mT
                                     End If
                                     If DateDiff("d", mmDate, Now) > 0 Then
-                                        mT = "{description: '" & GanttText(mmRaum2) & "',thresholds: [],markers: [],activities: [{ code: 'REV', description: '', begin: createDate('00:00',1), end: createDate('00:00',1), color: 'silver' },"
+                                        mT = "{description: '" & GanttText(mmRaumTisch) & "',thresholds: [],markers: [],activities: [{ code: 'REV', description: '', begin: createDate('00:00',1), end: createDate('00:00',1), color: 'silver' },"
                                     Else
-                                        mT = "{description: '" & GanttText(mmRaum2) & "',thresholds: [],markers: [{ description: 'Jetzt', when: createDate('" & Hour(Now) & ":" & Minute(Now) & "'), onClick: null }],activities: [{ code: 'REV', description: '', begin: createDate('00:00',1), end: createDate('00:00',1), color: 'silver' },"
+                                        mT = "{description: '" & GanttText(mmRaumTisch) & "',thresholds: [],markers: [{ description: 'Jetzt', when: createDate('" & Hour(Now) & ":" & Minute(Now) & "'), onClick: null }],activities: [{ code: 'REV', description: '', begin: createDate('00:00',1), end: createDate('00:00',1), color: 'silver' },"
 
                                     End If
 
@@ -330,8 +330,8 @@ Public Class frm_Webserver
                                 mT = mT & "{color: '#" & Mid(RandomRGBColor.Name, 1, 6) & "', code: 'REV', description: '" & GanttText(Replace(dRow("Name"), ",", "")) & "<br>" & GanttText(dRow("Anz")) & " Personen<br>" & GanttText(dRow("TBemerkung")) & "<br>" & GanttText(dRow("Anlass")) & "', begin: createDate('" & Format(dRow("Reservierdatum"), "HH:mm") & "'), end: createDate('" & Format(DateAdd("n", dRow("Dauer"), dRow("Reservierdatum")), "HH:mm") & "') },"
 
                             Next
-                            mggg = mggg & mT & "]}"
-                            buffer = Replace(buffer, "@@GANTTDATA@@", mggg)
+                            mGanttDaten = mGanttDaten & mT & "]}"
+                            buffer = Replace(buffer, "@@GANTTDATA@@", mGanttDaten)
                             Dim mmCount As Integer = mmTerminTabelle.Tables(0).Rows.Count
 
                             buffer = Replace(buffer, "@@ANZAHL@@", " | " & mmCount & " Reservierungen")
@@ -366,11 +366,11 @@ Public Class frm_Webserver
                         buffer = Replace(buffer, "@@SUBMITSAVE@@", "")
                         buffer = Replace(buffer, "@@SUCHE@@", HtmlText(mmSuche))
                     End If
-                    Dim data As Byte() = AsciiEns.GetBytes(buffer)
+                    Dim data As Byte() = TextEncoding.GetBytes(buffer)
                     response.ContentLength64 = data.Length
-                    Dim ouput As Stream = response.OutputStream
-                    ouput.Write(data, 0, data.Length)
-                    ouput.Close()
+                    Dim output As Stream = response.OutputStream
+                    output.Write(data, 0, data.Length)
+                    output.Close()
                 Else
                     response.StatusCode = 404
                 End If
@@ -417,16 +417,16 @@ Public Class frm_Webserver
         End If
     End Sub
     Private Sub mainRequestLoop()
-        Dim tt() As System.Net.IPAddress
-        Dim tte As System.Net.IPAddress
+        Dim mAddresses() As System.Net.IPAddress
+        Dim mAddress As System.Net.IPAddress
         Try
             listener = New HttpListener()
             listener.Prefixes.Add("http://*:" + Port.ToString() + "/" + basePath + "/")
             listener.Start()
-            tt = System.Net.Dns.GetHostByName(System.Net.Dns.GetHostName()).AddressList
+            mAddresses = System.Net.Dns.GetHostByName(System.Net.Dns.GetHostName()).AddressList
 
-            tte = tt(0)
-            WebserverAccessUrl = "Http://" & tte.ToString & ":" & Port.ToString & "/web/index.htm"
+            mAddress = mAddresses(0)
+            WebserverAccessUrl = "Http://" & mAddress.ToString & ":" & Port.ToString & "/web/index.htm"
 
             UpdateListBox("Init webserver with url " & WebserverAccessUrl)
             While True

@@ -95,20 +95,20 @@ Module mod_Webserver
         Return 0
     End Function
     Function HTMLProgressbarRäume(mDate As Date) As String
-        Dim mRaumGesamtern As String
+        Dim mRäumeHTML As String
         Dim sSQL As String = "Select * from StammdatenRaum order by Raum_Sortierung asc"
         Dim mRS As New ADODB.Recordset
         mRS = ReceiveSQL(sSQL)
         Do Until mRS.EOF
             Dim mRaum As New Raum(mRS.Fields("Raum_ID").Value)
-            Dim mGesamtPersonen As Long = mRaum.Raum_PersonenGesamtSum(mDate)
-            mRaumGesamtern = mRaumGesamtern & "<progress style='width:100px;' value='" & mRaum.Raum_MaxPersonen - mGesamtPersonen & "' max='" & mRaum.Raum_MaxPersonen & "'></progress>&nbsp;<font style='font-family:Arial;font-size:12px;'>" & mRaum.Raum_Bezeichnung & "</font><br>"
+            Dim mFreiePlätze As Long = mRaum.Raum_FreiePlätze(mDate)
+            mRäumeHTML = mRäumeHTML & "<progress style='width:100px;' value='" & mRaum.Raum_MaxPersonen - mFreiePlätze & "' max='" & mRaum.Raum_MaxPersonen & "'></progress>&nbsp;<font style='font-family:Arial;font-size:12px;'>" & mRaum.Raum_Bezeichnung & "</font><br>"
             mRaum = Nothing
             mRS.MoveNext()
         Loop
         mRS.Close()
         mRS = Nothing
-        Return mRaumGesamtern
+        Return mRäumeHTML
     End Function
     Function LoadDokuments(mTermin_ID As String) As String
         Dim mDokumentenHTML As String
