@@ -11,7 +11,7 @@ Public Class frm_Computerbrowser
     Private Sub Tim_Start_Tick(sender As Object, e As EventArgs) Handles tim_Start.Tick
 
         Dim dt As DataTable
-        Dim window As System.Data.Sql.SqlDataSourceEnumerator
+        Dim mEnumerator As System.Data.Sql.SqlDataSourceEnumerator
         Dim r As DataRow
         Dim c As DataColumn
 
@@ -21,9 +21,9 @@ Public Class frm_Computerbrowser
         TreeView1.Enabled = False
         lbl_bittewarten.Visible = True
 
-        window = System.Data.Sql.SqlDataSourceEnumerator.Instance
+        mEnumerator = System.Data.Sql.SqlDataSourceEnumerator.Instance
         ' GetDataSources blocks until the network scan ends and returns only servers that answer.
-        dt = window.GetDataSources
+        dt = mEnumerator.GetDataSources
         For Each r In dt.Rows
             For Each c In dt.Columns
                 If c.ColumnName = "ServerName" Then

@@ -127,7 +127,7 @@ Public Class frm_Dokumente
     Private Sub ShowDokuments()
         Dim objDataTable As New DataTable
         Dim objDataAdapter As OleDbDataAdapter
-        Dim connectionString As New OleDb.OleDbConnection(ConnectStringADO)
+        Dim mConnection As New OleDb.OleDbConnection(ConnectStringADO)
         Dim strSQL As String
         If ch_ZeigeVersionen.Checked = True Then
             ' Sorting by name, then date descending, groups the versions of one file with the
@@ -136,10 +136,10 @@ Public Class frm_Dokumente
         Else
             strSQL = "Select * From DokumenteView where Termin_ID=" & Termin_ID & " and Dokument_Deaktiviert=0 order by Dokument_Name asc, Dokument_ErstellDatum desc"
         End If
-        connectionString.Open()
-        objDataAdapter = New OleDb.OleDbDataAdapter(strSQL, connectionString)
+        mConnection.Open()
+        objDataAdapter = New OleDb.OleDbDataAdapter(strSQL, mConnection)
         objDataAdapter.Fill(objDataTable)
-        connectionString.Close()
+        mConnection.Close()
         grid_Dokumente.DataSource = objDataTable
         ' Each named column must exist in DokumenteView, or Columns returns Nothing and this line
         ' throws.

@@ -142,7 +142,7 @@ Public Class frm_KundeSuche
     End Sub
 
     Private Sub cmd_Neu_Click(sender As Object, e As EventArgs) Handles cmd_Neu.Click
-        Dim mySuche As frm_Kunden
+        Dim myFrm As frm_Kunden
 
 
         For Each mFrm As Form In Application.OpenForms.OfType(Of Form).ToArray()
@@ -152,11 +152,11 @@ Public Class frm_KundeSuche
             End If
         Next
 
-        mySuche = New frm_Kunden
-        mySuche.Kunde_Neu = True
-        mySuche.AlsMitarbeiter = AlsMitarbeiter
-        mySuche.FormOpener = Me
-        mySuche.ShowDialog()
+        myFrm = New frm_Kunden
+        myFrm.Kunde_Neu = True
+        myFrm.AlsMitarbeiter = AlsMitarbeiter
+        myFrm.FormOpener = Me
+        myFrm.ShowDialog()
 
         KundenTabelle(ts_SucheText.Text)
     End Sub

@@ -105,7 +105,7 @@ Public Class frm_Kunden
         Kunde_ID = mKunde.Kunden_ID
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_Neu.Click
+    Private Sub cmd_Neu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_Neu.Click
         Call Neuer_Kunde()
 
     End Sub

@@ -1,5 +1,5 @@
 Public Class frm_Update
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles cmd_TiescheTabelleErstellen.Click
+    Private Sub cmd_TiescheTabelleErstellen_Click(sender As Object, e As EventArgs) Handles cmd_TiescheTabelleErstellen.Click
         ' An error stops the loop; this routine opens no transaction, so changes already sent
         ' remain.
         On Error GoTo fehler

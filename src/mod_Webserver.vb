@@ -15,7 +15,7 @@ Module mod_Webserver
         mRS.Close()
         Return mDropdown
     End Function
-    Public Function HTMLDropdowCounternLoad(mFieldNameHTML As String, mMin As Long, mMax As Long, mStandard As Long) As String
+    Public Function HTMLDropdownCounterLoad(mFieldNameHTML As String, mMin As Long, mMax As Long, mStandard As Long) As String
         Dim mDropdown As String = "<select class='select' name='" & mFieldNameHTML & "'>"
         Dim mSelected As String
         For I As Long = mMin To mMax
