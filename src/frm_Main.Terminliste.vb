@@ -1,7 +1,6 @@
 Imports System.Web
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement.StartPanel
 Imports System.Drawing.Printing
-Imports Framework.Controls.ProgressBar
 
 Partial Public Class frm_Main
     Inherits System.Windows.Forms.Form
