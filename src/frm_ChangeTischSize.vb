@@ -25,13 +25,10 @@ Public Class frm_ChangeTischSize
     End Sub
 
     Private Sub FillAnzahl()
-        Dim dicPersonen As New Dictionary(Of String, String)
         Dim cnt As Integer
-        Dim intMax As Integer
 
         ' Offers seat counts 1 to MaxGästezahl; zero or less leaves the list empty.
-        intMax = MaxGästezahl
-        For cnt = 1 To intMax
+        For cnt = 1 To MaxGästezahl
             Me.com_Personen.Items.Add(cnt)
         Next
 

@@ -224,7 +224,6 @@ ErrorHandler:
     Protected Sub PrintDocument1_PrintPage(sender As Object, e As PrintPageEventArgs)
 
         If EmpGrid.Rows.Count = 0 Then Exit Sub
-        Dim DrawWidth As Integer = CInt(PrintDocument1.DefaultPageSettings.PrintableArea.Top)
         Dim myBrush As New SolidBrush(Color.Black)
         Dim myFont As New Font("arial", 9)
 

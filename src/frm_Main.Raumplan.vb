@@ -57,9 +57,9 @@ Partial Public Class frm_Main
 
     Public Sub TischeInit()
 
-        Dim mTab As TabPage, mPersonenCount As String, mgesamtPersonen As Long
+        Dim mTab As TabPage
 
-        Dim Größe As Drawing.Font, Bold As Drawing.Font, InfoFont As Drawing.Font
+        Dim Größe As Drawing.Font, InfoFont As Drawing.Font
 
         'Restaurant Raum kopieren und Tische einsetzen
         Cursor.Current = Cursors.WaitCursor
@@ -67,7 +67,6 @@ Partial Public Class frm_Main
         SetLog("Init tables")
 
         Größe = New Font("Arial", 11, Drawing.FontStyle.Regular)
-        Bold = New Font("Arial", 12, Drawing.FontStyle.Bold)
         InfoFont = New Font("Sans Serif", 8, Drawing.FontStyle.Regular)
 
         ' Clearing the panel keeps a repeated init from duplicating the overview bars.
@@ -121,8 +120,6 @@ Partial Public Class frm_Main
 
 
                     Dim mTisch As New Tische(ctrl.Tag, "")
-                    mgesamtPersonen = mTisch.Tisch_MaxPersonen
-                    mPersonenCount = mgesamtPersonen
 
 
                     Dim mb As XpProgressBar = New XpProgressBar

@@ -37,11 +37,9 @@ Partial Public Class frm_Main
     Private Sub LoadDragDrop()
         If ch_DesignMode.Checked = False Then Exit Sub
 
-        Dim crntTab As TabPage
         Dim iTab As Integer
 
         For iTab = 0 To tab_Räume.TabPages.Count - 1
-            crntTab = tab_Räume.TabPages(iTab)
             For Each objCrnt As Control In tab_Räume.TabPages(iTab).Controls
                 ' Only the buttons built in LoadTische are named "Tisch" plus an ID, and the text
                 ' comparison ignores case. LoadTische must therefore run before this, or no table
@@ -59,12 +57,9 @@ Partial Public Class frm_Main
     End Sub
 
     Private Sub RemoveDragDrop()
-        Dim crntTab As TabPage
         Dim iTab As Integer
 
         For iTab = 0 To tab_Räume.TabPages.Count - 1
-            crntTab = tab_Räume.TabPages(iTab)
-
             For Each objCrnt As Control In tab_Räume.TabPages(iTab).Controls
                 If InStr(1, objCrnt.Name, "Tisch", CompareMethod.Text) > 0 Then
                     ' RemoveHandler with the same AddressOf detaches the handler that LoadDragDrop

@@ -114,7 +114,6 @@ Public Class frm_Webserver
         Private Function SearchTerminIDForDelete(mList As ArrayList) As Boolean
             For Each r As MyItem In mList
                 If InStr(1, r.Name, "DEL_", vbTextCompare) > 0 Then
-                    Dim rec As New ADODB.Recordset
                     Dim sql As String
                     Dim mmTerminID As Long
                     If Long.TryParse(Replace(r.Name, "DEL_", ""), mmTerminID) Then
@@ -270,7 +269,7 @@ Public Class frm_Webserver
                             LastTerminID = mTermin.Termin_ID
                             mTermin.Save()
                         Else
-                            Dim mmReturn As Object = SearchTerminIDForDelete(myList)
+                            SearchTerminIDForDelete(myList)
 
                         End If
                         If IsDate(mmDate) = False And mmAnzeigen = "" Then

@@ -95,7 +95,6 @@ Module mod_Main
 
     Public Function SendSQL(msql As String)
 
-        Dim I As Long
         Dim mMessage As String
 
         Cursor.Current = Cursors.WaitCursor
@@ -128,8 +127,6 @@ Module mod_Main
 
     Public Function ReceiveSQL(mSQL As String) As ADODB.Recordset
 
-        Dim I As Long
-        Dim myDb As Connection
         Dim myRecordset As Recordset
         Dim mMessage As String
         Dim TimerStart As Double
@@ -571,7 +568,6 @@ Fehler:
     Public Sub UpdateDatabase()
 
         Dim myArray As List(Of String)
-        Dim WinFile As String
 
         Dim I As Integer
         Dim myMessage As String
@@ -853,12 +849,9 @@ Fehler:
 
     Public Sub ResetTischColour()
 
-        Dim mTab As TabPage
         Dim I As Integer
 
         For I = 0 To frm_Main.tab_Räume.TabCount - 1
-            mTab = frm_Main.tab_Räume.TabPages.Item(I)
-
             For Each ctl As Control In frm_Main.tab_Räume.TabPages.Item(I).Controls
                 If InStr(1, ctl.Name, "Tisch", vbTextCompare) > 0 Then
 
