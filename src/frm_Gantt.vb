@@ -10,7 +10,7 @@ Public Class frm_Gantt
     End Sub
 
     Private Sub frm_Gantt_Load(sender As Object, e As EventArgs) Handles Me.Load
-        Dim mUrl As String = "http://localhost:9090/web/indexgantt.htm?date=" & Format(frm_Main.pick_Temin.Value, "dd.MM.yyyy")
+        Dim mUrl As String = "http://localhost:" & frm_Webserver.Port & "/" & frm_Webserver.basePath & "/indexgantt.htm?date=" & Format(frm_Main.pick_Temin.Value, "dd.MM.yyyy")
         If Type.GetType("Mono.Runtime") Is Nothing Then
             web_Gantt.Navigate(mUrl)
         Else

@@ -13,8 +13,8 @@ Imports System.ComponentModel
 Public Class frm_Webserver
 
 #Region "Konstante, Variable"
-    Const basePath As String = "web"
-    Const Port As Integer = 9090
+    Friend Const basePath As String = "web"
+    Friend Const Port As Integer = 9090
     Dim listener As HttpListener
     Dim mainThread As Thread
     Private Delegate Sub updateListBoxHandler(msg As String)
@@ -425,7 +425,7 @@ Public Class frm_Webserver
             mAddresses = System.Net.Dns.GetHostByName(System.Net.Dns.GetHostName()).AddressList
 
             mAddress = mAddresses(0)
-            WebserverAccessUrl = "Http://" & mAddress.ToString & ":" & Port.ToString & "/web/index.htm"
+            WebserverAccessUrl = "Http://" & mAddress.ToString & ":" & Port.ToString & "/" & basePath & "/index.htm"
 
             UpdateListBox("Init webserver with url " & WebserverAccessUrl)
             While True
