@@ -139,7 +139,7 @@ ErrorHandler:
     Private Sub tab_Räume_SelectedIndexChanged(sender As Object, e As EventArgs) Handles tab_Räume.SelectedIndexChanged
         If StartInit = True Then Exit Sub
 
-        If Cal_Month.SelectedDates.Count > 0 Then
+        If cal_Month.SelectedDates.Count > 0 Then
             ResetTischColour()
 
             If TerminFormIsOpen() = True Then
@@ -151,7 +151,7 @@ ErrorHandler:
                     End If
                 Next
             End If
-            Dim Datum = Format$(DateValue(CType(Cal_Month.SelectedDates(0), String)), "dd.MM.yyyy") & " " & Hour(pick_Temin.Value) & ":" & Minute(pick_Temin.Value) & ":" & "00"
+            Dim Datum = Format$(DateValue(cal_Month.SelectedDates(0)), "dd.MM.yyyy") & " " & Hour(pick_Temin.Value) & ":" & Minute(pick_Temin.Value) & ":00"
 
             TischeUpdate(CDate(Datum), False)
 

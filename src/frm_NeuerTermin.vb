@@ -212,7 +212,7 @@ Public Class frm_NeuerTermin
         Dim myCollection As New Dictionary(Of String, String)
         ' Keys are minutes from 30 to 44640 (31 days) in 30-minute steps. Values are hours, so 90
         ' is shown as 1.5.
-        For i = 0 + 30 To 24 * 60 * 31 Step 30
+        For i = 30 To 24 * 60 * 31 Step 30
             myCollection.Add(CStr(i), CStr(i / 60))
         Next i
 

@@ -34,7 +34,7 @@ Public Class frm_ZeiterfassungUebersicht
         End If
         If com_Jahr.Text.ToString <> "" Then
             ' Val gives 0 for text that is not a number, so such a year matches no rows.
-            sqlWhere = Replace(sqlWhere, "#3", " and year(Zeiterfassung_DatetimeFrom)=" & CLng(Val(com_Jahr.Text.ToString)) & "")
+            sqlWhere = Replace(sqlWhere, "#3", " and year(Zeiterfassung_DatetimeFrom)=" & CLng(Val(com_Jahr.Text)) & "")
         End If
         sqlWhere = Replace(sqlWhere, "#1", "")
         sqlWhere = Replace(sqlWhere, "#2", "")
