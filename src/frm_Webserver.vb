@@ -102,10 +102,10 @@ Public Class frm_Webserver
             Next
         End Function
 
-        Private Function GetRequestItem2(mmItem As String, mList As ArrayList) As String
+        Private Function GetRequestItemFromList(mmItem As String, mList As ArrayList) As String
             For Each r As MyItem In mList
                 If r.Name = mmItem Then
-                    GetRequestItem2 = r.Data
+                    GetRequestItemFromList = r.Data
                     Exit For
                 End If
             Next
@@ -219,19 +219,19 @@ Public Class frm_Webserver
 
                         Dim mmAnzeigeAlle As Boolean
                         myList = GetRequestItemList(querystring)
-                        mmDate = GetRequestItem2("date", myList)
-                        mmName = GetRequestItem2("Name", myList)
-                        mmRaumID = GetRequestItem2("RaumID", myList)
-                        mmTime = GetRequestItem2("Time", myList)
-                        mmAnzahl = GetRequestItem2("Anzahl", myList)
-                        mmAnlass = GetRequestItem2("AnlassID", myList)
-                        mmSpeichern = GetRequestItem2("Speichern", myList)
-                        mmLastCall = GetRequestItem2("LastCall", myList)
-                        mmBemerkung = GetRequestItem2("Bemerkung", myList)
-                        mmRaumReserviert = GetRequestItem2("RaumReserviert", myList)
+                        mmDate = GetRequestItemFromList("date", myList)
+                        mmName = GetRequestItemFromList("Name", myList)
+                        mmRaumID = GetRequestItemFromList("RaumID", myList)
+                        mmTime = GetRequestItemFromList("Time", myList)
+                        mmAnzahl = GetRequestItemFromList("Anzahl", myList)
+                        mmAnlass = GetRequestItemFromList("AnlassID", myList)
+                        mmSpeichern = GetRequestItemFromList("Speichern", myList)
+                        mmLastCall = GetRequestItemFromList("LastCall", myList)
+                        mmBemerkung = GetRequestItemFromList("Bemerkung", myList)
+                        mmRaumReserviert = GetRequestItemFromList("RaumReserviert", myList)
 
-                        mmAnzeigen = GetRequestItem2("Anzeigen", myList)
-                        mmSuche = GetRequestItem2("Suche", myList)
+                        mmAnzeigen = GetRequestItemFromList("Anzeigen", myList)
+                        mmSuche = GetRequestItemFromList("Suche", myList)
                         If mmSuche <> "" Then
                             mmAnzeigen = "Alle"
                             mmDate = Now
