@@ -63,7 +63,7 @@ ErrorHandler:
     Private Sub SplitContainer1_MouseUp(sender As Object, e As MouseEventArgs) Handles SplitContainer1.MouseUp
     End Sub
 
-    Private Sub Grid_Termine_CellContentClick_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid_Termine.CellContentClick
+    Private Sub grid_Termine_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid_Termine.CellContentClick
 
     End Sub
 
