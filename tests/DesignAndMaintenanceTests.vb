@@ -55,6 +55,15 @@ Public Class DesignAndMaintenanceTests
         Dim Names As New List(Of String)
         OnUi(Sub() Names.AddRange(Main.LoadTerminTabelle("", 0, 0, #9/1/2031#, 0, True, 0, True, False, False).Tables(0).Rows.Cast(Of DataRow).Select(Function(R) CStr(R("Name")))))
         Assert.Contains("Gesichert", Names)
+        ' The restore from the INI goes through master; the program's connection comes back on its own database.
+        OnUi(Sub()
+                 Answer("OK")
+                 DatabaseRestore(Backup.FullName)
+             End Sub)
+        Using Connection As New SqlClient.SqlConnection(DatabaseSQLConnect)
+            Connection.Open()
+            Assert.True(CInt(New SqlClient.SqlCommand("select count(*) from Termine", Connection).ExecuteScalar()) > 0)
+        End Using
     End Sub
 
     <Fact>

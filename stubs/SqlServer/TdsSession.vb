@@ -11,6 +11,8 @@ Public Class TdsSession
     Private ReadOnly Client As TcpClient
     Private Stream As NetworkStream
     Private Database As String = "master"
+    Private LoginDatabase As String = "master"
+    Private Reset As Boolean
     Private Connection As SqliteConnection
     Private BrowseMode As Boolean
     Private Const PacketSize As Integer = 4096
@@ -27,6 +29,8 @@ Public Class TdsSession
             Dim Type As Byte
             Dim Data As Byte() = Nothing
             Do While ReadMessage(Type, Data)
+                ' A pooled connection handed out again asks for a reset: back to the login's database.
+                If Reset AndAlso Database <> LoginDatabase Then UseDatabase(LoginDatabase)
                 Select Case Type
                     Case &H12 : PreLogin()
                     Case &H10 : Login(Data)
@@ -50,6 +54,7 @@ Public Class TdsSession
         Dim Header(7) As Byte
         Do
             If Not ReadExactly(Header, 8) Then Return False
+            If Message.Length = 0 Then Reset = (Header(1) And &H18) <> 0
             Type = Header(0)
             Dim Length = (CInt(Header(2)) << 8) Or Header(3)
             Dim Body(Length - 9) As Byte
@@ -116,6 +121,7 @@ Public Class TdsSession
         Dim Length = BitConverter.ToUInt16(Data, 70)
         Dim Name = Encoding.Unicode.GetString(Data, Offset, Length * 2)
         If Name = "" Then Name = "master"
+        LoginDatabase = Name
         UseDatabase(Name)
         WriteEnvChange(4, "4096", "4096")
         Output.Write(CByte(&HE3)) : Output.Write(CUShort(3 + Collation.Length))
