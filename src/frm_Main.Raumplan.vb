@@ -595,7 +595,9 @@ Partial Public Class frm_Main
 
     Private Sub cmd_Heute_Click(sender As Object, e As EventArgs) Handles cmd_Heute.Click
 
-        ' The string is converted to a Date with the current culture, setting today at 16:00.
+        ' The string is converted to a Date with the current culture, setting today at 16:00;
+        ' the calendar selects today too, since the refresh takes its day from there.
+        cal_Month.SelectDate(DateValue(Now))
         pick_Temin.Value = Format(DateValue(Now), "dd.MM.yyyy") & " 16:00:00"
 
     End Sub

@@ -192,6 +192,14 @@ Public Class MainWindowTests
                  Main.pick_Temin.Value = #12/6/2031 8:00:00 PM#
                  Main.TischeUpdate(#12/6/2031 8:00:00 PM#, True)
                  Assert.Equal("Raum Gastraum überbucht !", Main.lbl_Hinweis.Text)
+                 ' Jetzt goes to today at 16:00, whichever day the calendar had selected.
+                 Main.cal_Month.SelectDate(#12/6/2031#)
+                 Main.cmd_Heute.PerformClick()
+             End Sub)
+        Threading.Thread.Sleep(1500)
+        OnUi(Sub()
+                 Assert.False(Main.tim_RefreshTische.Enabled)
+                 Assert.Equal(Today.AddHours(16), Main.pick_Temin.Value)
              End Sub)
     End Sub
 
